@@ -1,0 +1,51 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Thum_SizeM_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Thum_SizeS_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Thum_SizeSS_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuP_WideSize_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WidePic_SizeW_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WidePic_SizeH_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WidePic_SizeWH_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuA_終了_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
+    Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents WebBrowserLeft As System.Windows.Forms.WebBrowser
+    Friend WithEvents WebBrowserRight As System.Windows.Forms.WebBrowser
+    Friend WithEvents その他ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ButtonOnePN As System.Windows.Forms.Button
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents ButtonRotate As System.Windows.Forms.Button
+    Friend WithEvents ButtonPicGoRight As System.Windows.Forms.Button
+    Friend WithEvents ButtonPicGoLeft As System.Windows.Forms.Button
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents ButtonGoDown As System.Windows.Forms.Button
+    Friend WithEvents ButtonGoUp As System.Windows.Forms.Button
+    Friend WithEvents LabelPicName As System.Windows.Forms.Label
+    Friend WithEvents SplitContainer3 As System.Windows.Forms.SplitContainer
+    Friend WithEvents サムネイルの画像品質ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuP_Thum_QH_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuP_Thum_QM_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuP_Thum_QL_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer4 As System.Windows.Forms.SplitContainer
+    Private WithEvents ToolStripComboBox1 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ProgressBarPic As System.Windows.Forms.ProgressBar
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents 印刷ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuA_印刷プレビュー_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuA_印刷通常_Setup_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LabelLineNo As System.Windows.Forms.Label
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuP_図の説明文ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RichTextBox2 As System.Windows.Forms.RichTextBox
+    Friend WithEvents ButtonDataNew As System.Windows.Forms.Button
+    Friend WithEvents MenuA_複数キーソートToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuA_印刷一括紙出力_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Prt_Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents Thum_SizeLL_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ButtonPrintSome As System.Windows.Forms.Button
+End Class

@@ -1,0 +1,52 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ContextMenuTxt As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents MenuT_CopyMono_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparatorHighLight As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuT_ハイライト編集ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_マーキング編集ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparatorJump As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuT_Jump_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT2_請求の範囲ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT2_詳細な説明ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT2_解決しようとする課題ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT2_実施の形態ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT2_効果ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT2_図面の簡単な説明ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT2_補正書ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuT_Net_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_選択文をマルチ翻訳googleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_GooEJ_ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_選択Alk英和_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_Google_ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator21 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuT_Ipdl_SelectedWord_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator26 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuT_Espace As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_Uspto As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_Ipdl As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuT_SRP_This_ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_FPO As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_PLens As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_FindWord_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_DispPic_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparatorChgTxtPdf As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuT_XChgPdf_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparatorSetting As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_背景色ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_LineMa_ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LineL_ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LineM_ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LineS_ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_Juuzoku_ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_Zenki_ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuT_SitaZuke_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuT_FontSize_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Font8_ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+End Class
