@@ -8,6 +8,13 @@ Imports WindowsApplication1.Form1
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    Public sCurPicPatNo As String
+    Public sCurPrtFile As String
+    Public sCurPrtPatNo As String
+    Public bCntr_SplitOpe As Boolean
+    Public bCntr_PdfThumMode As Boolean
+    Public iSplitterType As Integer
+
     ''' -------------------------------------------------------
     ''' <summary>
     ''' PDFテキストファイルとＰＤＦファイルを１６：１３のエリアに表示する設定をする

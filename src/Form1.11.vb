@@ -20,7 +20,6 @@ Partial Public Class Form1
 
     Private bFormClosing As Boolean              'Exit Now!!
     '■キー
-    Private Const VK_UP As Integer = 38
 
     Private bIsDoing_SetTxtAndPic As Boolean
     Private Const PRN_INF_BLD As Integer = 32

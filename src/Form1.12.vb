@@ -29,7 +29,6 @@ Partial Public Class Form1
     Private Const VK_LEFT As Integer = &H25
     Private Const VK_RIGHT As Integer = &H27
     Private Const VK_UP As Integer = &H26
-    Public Declare Function GetAsyncKeyState Lib "user32.dll" (ByVal vKey As Integer) As Integer
 
     Private Sub subCntr_Key_PictureBox1_KeyDown(ByVal aKeyCode As Integer, ByVal aKeyModify As Integer, ByVal aKeyDummy As Boolean)
         '********************************************************************************

@@ -564,7 +564,7 @@ Partial Public Class Form1
             Call subList_SetShosiColForm()                       '書誌順から書誌列を設定する()
 
         Catch expExcept As Exception
-            MsgBox("エラーが発生しました(書誌列の設定)", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.OkOnly + MsgBoxStyle.MsgBoxDefaultButton1)      '総情報を吐き出す
+            MsgBox("エラーが発生しました(書誌列の設定)", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.OkOnly + MsgBoxStyle.DefaultButton1)      '総情報を吐き出す
         End Try
 
     End Sub
@@ -613,7 +613,7 @@ Partial Public Class Form1
             Call subFam_MenuViewAll_Select(sender, e)
 
         Else
-            MsgBox("右クリックのポップアップメニューでエラーです" & vbCrLf & "[" & str & "]", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.OkOnly + MsgBoxStyle.MsgBoxDefaultButton1)      '総情報を吐き出す
+            MsgBox("右クリックのポップアップメニューでエラーです" & vbCrLf & "[" & str & "]", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.OkOnly + MsgBoxStyle.DefaultButton1)      '総情報を吐き出す
         End If
 
     End Sub

@@ -8,7 +8,6 @@ Partial Public Class Form1
 
     '以下はサブルーチン内での列ズレの無いようにするための変数
 
-    Private Const VK_UP = &H26  ''↑ｷｰ
 
     Public bExistFilterForm As Boolean
     Public iFilter_SelectingCol As Integer  '表示されたフィルタ選択中の列

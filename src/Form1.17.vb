@@ -11,6 +11,9 @@ Imports myPrintDocument
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    Public bOptMsgOff(1) As Boolean
+    Private sw As New Stopwatch
+
     Private Sub TextBoxMemo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxMemo.TextChanged
         ' Changes are recorded only in watch mode. Edits in other modes do not set
         ' bCntr_ChangedNormal.

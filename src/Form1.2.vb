@@ -14,7 +14,14 @@ Imports System.Xml.Serialization
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub Form1_Shown(sender As Object, e As System.EventArgs)
+    Public Const SETUP_VER As String = "1.43"
+    Public Const FILE_FILTER As String = "filter.xml"
+    Public Const FILE_STYLE As String = "style.xml"
+    Public sPrt_DefaultPrinter As String
+    Private syncobj2 As New Object
+    Private Declare Sub CoFreeUnusedLibraries Lib "ole32.dll" ()
+
+    Private Sub Form1_Shown(sender As Object, e As System.EventArgs) Handles MyBase.Shown
 
         '変数初期化
 
@@ -177,7 +184,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub Form1_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub Form1_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim msgRtn As Integer
 
         iMainMode1 = STATE90_Exit

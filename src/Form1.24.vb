@@ -2,6 +2,11 @@ Imports WindowsApplication1.FilterClass
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    Public sLogFilterWord1() As String = {"", "", "", "", "", "", "", "", "", ""}
+    Public sLogFilterWord2() As String = {"", "", "", "", "", "", "", "", "", ""}
+    Public sLogFilterExcept1() As String = {"", "", "", "", "", "", "", "", "", ""}
+    Public sLogFilterExcept2() As String = {"", "", "", "", "", "", "", "", "", ""}
+
 
     Private Sub DataGridView1_CellMouseClick(sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
         ' The column is recorded before the button is checked, so it is set for left and right

@@ -23,7 +23,7 @@ Partial Public Class Form1
     Dim iBaseSizeW As Integer
     Dim iPicWideVId As Integer                            'ワイド表示時の図の有効ID番号
     Dim iPicOrgCount As Integer
-    Dim LockTiff As Object
+    Dim LockTiff As New Object
     Dim imgThum As Bitmap
     Dim iPicId(,) As Integer
 

@@ -25,6 +25,7 @@ Partial Public Class Form1
     Public sGazDirFam As String 'v51b 20130919 FamilyData
 
     Public Const STATE20_Watch As Integer = 20 'カレント行変更していた時に、次Threadがかからないようにする。  v04c Mode 10 20  20150316
+    Public Const STATE90_Exit As Integer = 90
 
     Public iMainMode1 As Integer ' //スレッド多重起動制限   1...処理中 ..20140111
 
@@ -40,6 +41,11 @@ Partial Public Class Form1
 
     '2016(H28)/02/16 [フィルタ]
     Public oFilter() As FilterColumn                        ' フィルタ用内部テーブル
+    Public Enum EnListXCol_NO
+        FamilyNo = 4
+        FileName = 5
+        Result = 6
+    End Enum
     ''' <summary>
     ''' Writes the grid as a Shift_JIS CSV, replacing any existing file. An empty path does nothing,
     ''' and a read-only target is refused before the file is opened.

@@ -18,6 +18,7 @@ Partial Public Class Form1
     Private iChk_PageAll As Integer
     Private iPrt_Notice As Integer
     Private Const PRN_INF_PIC As Integer = 128
+    Private Const PRN_INF_HOS As Integer = 64
     Private Const WM_USER As Integer = 1024
 #End Region
 

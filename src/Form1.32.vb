@@ -10,7 +10,6 @@ Partial Public Class Form1
 
     'Listブレークポイントフラグの定数
 
-    Private Const WM_USER As Integer = &H400
 
 #End Region
 

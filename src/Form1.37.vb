@@ -3,6 +3,8 @@ Imports System.Xml.XPath
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    Private oLockClickedGrid As New Object
+
 
     ''' <summary>
     ''' Converts one gazette XML string into the three panes. RichTextBox1 gets the full text,

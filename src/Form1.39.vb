@@ -5,6 +5,8 @@ Imports System.Runtime.InteropServices
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    Public sGxmlVer As String
+
     'Gxmlから、テキストに変換する
     Private Sub subTxt_GxmlToText(ByRef aDat As String, ByVal aPatNo As String)
 

@@ -7,6 +7,13 @@ Imports System.Runtime.InteropServices
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    Public Const C_HL_NAME_TXT_KOUSOKU As String = "高速"
+    Public Const C_HL_NAME_TXT_NORMAL As String = "普通"
+    Public ReadOnly C_COLOR_HL_BACK As Color = Color.Yellow
+    Public ReadOnly C_COLOR_HL_FORE As Color = Color.Black
+    Private Const EM_SETPARAFORMAT As Integer = &H447
+    Private Declare Auto Function SendMessage Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As IntPtr, ByRef lParam As PARAFORMAT2) As IntPtr
+
     ''' <summary>
     ''' Non-numeric item text makes CInt throw. A size outside 8 to 14 only shows a message and is
     ''' still applied.

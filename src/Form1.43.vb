@@ -32,7 +32,7 @@ Partial Public Class Form1
     ''' lock is re-entrant on the same thread, so it does not block a second run started from inside
     ''' Application.DoEvents.
     ''' </summary>
-    Private syncobj As Object
+    Private syncobj As New Object
 
     Private sKeyWord_Temp As String
 

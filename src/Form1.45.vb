@@ -2,8 +2,8 @@ Imports System.Runtime.InteropServices
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
+    Public bTxtSel As Boolean = True
 
-    Private Const PRN_INF_BLD As Integer = &H20
 
     Dim iFindSelectedStart As Integer
     Dim iFindSelectedLen As Integer
@@ -344,4 +344,21 @@ Partial Public Class Form1
         End If
     End Sub
 
+
+    Public Sub subFindWord_Next(ByVal aWord As String, ByVal aDir As Integer, ByVal aOpt As Integer, ByVal RTBox As RichTextBox)
+    End Sub
+
+    Public Sub subFindWord_Change()
+    End Sub
+
+    Public Sub subFindWord_Cancel()
+    End Sub
+
+    Public Function fFindWord_CompPicNo(ByVal sWord As String, ByVal iStart As Integer, ByVal iDir As Integer) As Integer
+        Return -1
+    End Function
+
+    Public Function fFindWord_CompEng(ByVal sWords As String, ByVal iStart As Integer, ByVal iDir As Integer) As Integer
+        Return -1
+    End Function
 End Class

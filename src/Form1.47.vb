@@ -499,4 +499,15 @@ Partial Public Class Form1
         Next
     End Sub
 
+
+    Public Sub subList_SetShosiAll(ByVal iStartRow As Integer, ByVal iCount As Integer)
+    End Sub
+
+    Public Function bFcList_IsExistShosi(ByVal iRow As Integer) As Boolean
+        Return False
+    End Function
+
+    Public Function bFcList_SetShosiOne(ByVal iRow As Integer) As Boolean
+        Return False
+    End Function
 End Class

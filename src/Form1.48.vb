@@ -12,6 +12,21 @@ Imports System.Windows.Forms
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    Public Const C_TIPS_MARKING1 As String = "選択範囲にマーキングします。"
+    Public Const C_TIPS_MARKING2 As String = "マーキングは全文タブでのみ使用できます。"
+    Private Const EM_SETLANGOPTIONS As Integer = &H478
+    Private Const EM_GETLANGOPTIONS As Integer = &H479
+    Private Declare Auto Function SendMessage2 Lib "user32.dll" Alias "SendMessage" (ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
+    Public fFormTip As FormTip
+    Public bToolTipShown As Boolean
+    Public sToolTipText As String
+    Public iTipMaxStr As Integer
+    Public iTipLineAll As Integer
+    Public iTipLineSpace As Integer
+    Public iTimerCount As Integer
+    Public pMousePoint As Point
+    Public bRichTextBox123_AutoSelect_Act As Boolean = True
+
 
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1Text.SelectedIndexChanged
         'ハイライト及びマーキングの使用可否制御

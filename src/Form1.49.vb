@@ -26,6 +26,7 @@ Partial Public Class Form1
         なし
         要約フィルタ = 2
     End Enum
+    Public iTestMode As TEST_MODE = TEST_MODE.なし
 
     'こんな時のためにデリゲート
     Public Delegate Sub SetDelegate(ByVal aEnable As Boolean)

@@ -10,10 +10,10 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
 
-    Dim sTxtKW_Word() As String                 'Key Words for Searching (Search, delete)
-    Dim sTxtKW_BColor() As Color                'Back Colors of the Key Words
-    Dim sTxtKW_FColor() As Color                'Font Colors of the Key Words
-    Dim sTxtKE_Word() As String                 'Key Words for Erasing
+    Dim sTxtKW_Word(7) As String                 'Key Words for Searching (Search, delete)
+    Dim sTxtKW_BColor(7) As Color                'Back Colors of the Key Words
+    Dim sTxtKW_FColor(7) As Color                'Font Colors of the Key Words
+    Dim sTxtKE_Word(1) As String                 'Key Words for Erasing
 
     Public iTxt_ModeHighlight As Integer 'Highlight Method
     Public iLimitHighLightN As Integer 'Number of Characters to highlight

@@ -47,7 +47,7 @@ Partial Public Class Form1
     Public iCodeFormW As Integer
     Public iCodeFormX As Integer
     Public iCodeFormY As Integer
-    Public bTmenuDsp() As Boolean   'メニュー表示   true表示 : false非表示()
+    Public bTmenuDsp(10) As Boolean   'メニュー表示   true表示 : false非表示()
     Public bCntr_PdfPageCntr As Boolean
     Public iCntr_PdfPageMode As Integer
     Public bAutoSelection As Boolean '追加 2015/6/12

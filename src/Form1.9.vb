@@ -18,12 +18,6 @@ Partial Public Class Form1
     '' 前の行の行数
 
     ''設定(書誌)
-    Public Const LIST_COL_SHUDAY As Integer = 11
-    Public Const LIST_COL_SHUNO As Integer = 12
-    Public Const LIST_COL_REGNO As Integer = 13
-    Public Const LIST_COL_REGDAY As Integer = 15
-    Public Const LIST_COL_IPC As Integer = 17
-    Public Const LIST_COL_FI As Integer = 18
     Public Const LIST_COL_FT As Integer = 19
     '' ファミリ関連
     Public Const LIST_COL_FMERR As Integer = 22

@@ -55,12 +55,14 @@ Partial Public Class Form1
     Friend WithEvents 要否項目チェックToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents コード項目チェックToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItemFilter列アイテム As ToolStripMenuItem
+    Public sDir_Default As String
+    Public INFO_VERSION As String
 
     ''' <summary>
     ''' Allows only one running copy: another process with the same name as this one makes the new
     ''' copy show a warning and quit before any folder setup.
     ''' </summary>
-    Private Sub Form1_Load(sender As System.Object, e As System.EventArgs)
+    Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         '複数起動を禁止する
         If System.Diagnostics.Process.GetProcessesByName(System.Diagnostics.Process.GetCurrentProcess().ProcessName).Length > 1 Then
             ' vbMsgBoxSetForeground brings the warning in front of other windows, because this
@@ -86,6 +88,7 @@ Partial Public Class Form1
         Form7Marker.subForm7_Init(Me)
         ' The result is checked through a file in the Sys folder; only 0 leads to creating the
         ' Backup folder, and any other value leaves it alone.
+        If Not System.IO.Directory.Exists(sGazDirSys) Then System.IO.Directory.CreateDirectory(sGazDirSys)
         iDrvRewriteType = CInt(i_CheckHd(sGazDirSys & "_HdCheck.txt"))
         If iDrvRewriteType = 0 Then
             ' The folder is created only when missing, so the backup files already in it are kept.

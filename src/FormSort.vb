@@ -1,0 +1,3 @@
+Public Class FormSort
+
+End Class
