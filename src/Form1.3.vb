@@ -30,7 +30,7 @@ Partial Public Class Form1
     Public iMainMode1 As Integer ' //スレッド多重起動制限   1...処理中 ..20140111
 
     'V44zj
-    Private sCntr_DirLstIn As String ' 設定 Lst
+    Public sCntr_DirLstIn As String ' 設定 Lst
     Private sCntr_DirCsvOut As String ' 設定 Lst
 
     'TRV 20150107
@@ -40,7 +40,7 @@ Partial Public Class Form1
     Dim sRecursionLimit As Integer
 
     '2016(H28)/02/16 [フィルタ]
-    Public oFilter() As FilterColumn                        ' フィルタ用内部テーブル
+    Public oFilter(-1) As FilterColumn                        ' フィルタ用内部テーブル
     Public Enum EnListXCol_NO
         FamilyNo = 4
         FileName = 5
