@@ -427,6 +427,58 @@ Partial Public Class Form1
         End Try
 
     End Sub
+
+    '#####################################################################################################
+    '複数キーソート（FormSort）
+    'キーの比較で決めた順位を追加列に入れ、その列でソートする（SortColumn と同じ手順）
+    '#####################################################################################################
+    Public Sub SortColumnKeys(ByVal sKeyName() As String, ByVal bKeyDesc() As Boolean)
+        Dim iColNo As Integer
+        Dim iLoop1 As Integer
+        Dim iPreMode As Integer
+        Dim iRows As New List(Of Integer)
+
+        Try
+            '行の順番をキーの比較で決める
+            For iLoop1 = 0 To DataGridView1.RowCount - 1
+                iRows.Add(iLoop1)
+            Next
+            iRows.Sort(Function(r1 As Integer, r2 As Integer) fnList_CompareKeys(sKeyName, bKeyDesc, r1, r2))
+
+            '追加列を作って順位を入れる（データ処理中にして、ファミリへのコピー等をさせない）
+            DataGridView1.Columns.Add("sort1", "sort1")
+            iColNo = DataGridView1.Columns.Count - 1
+            iPreMode = iMainMode1
+            iMainMode1 = 30
+            For iLoop1 = 0 To iRows.Count - 1
+                DataGridView1.Item(iColNo, iRows(iLoop1)).Value = Format(iLoop1, "0000000")
+            Next
+            iMainMode1 = iPreMode
+
+            '順位でソート
+            DataGridView1.Sort(DataGridView1.Columns(iColNo), System.ComponentModel.ListSortDirection.Ascending)
+            '追加列を消す
+            DataGridView1.Columns.Remove(DataGridView1.Columns(iColNo))
+            'ソートの矢印を消す
+            For iLoop1 = 0 To DataGridView1.Columns.Count - 1
+                DataGridView1.Columns(iLoop1).HeaderCell.SortGlyphDirection = SortOrder.None
+            Next
+
+            '現在の行とかNo./全件数とかの更新
+            subCntr_LabelLineNo_Set()
+            subList_BtnSet()
+
+            '編集中の時、コードジャンプしてもらう。
+            If Form4CodeWrt.Created Then
+                Form4CodeWrt.subLineMove(iListCurrent)
+            End If
+
+        Catch ex As Exception
+            MsgBox("データ異常がありました" & vbCrLf & _
+                   "( 発生場所:SortColumnKeys )", MsgBoxStyle.Critical, "エラー発生")
+        End Try
+
+    End Sub
     '#####################################################################################################
     'ソート、フィルターに関係する関数(カウンター関係とかも)
     '▼開始▼

@@ -13,13 +13,53 @@ Partial Public Class Form1
     '2010.12.06 バグ修正　チェックボックスソート（降順）の時に一部正常でなかった
     '--------------------------------------------------
     Private Sub DataGridView1_SortCompare(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewSortCompareEventArgs) Handles DataGridView1.SortCompare
-        Dim s1 As String, s2 As String, s1Pn As String, s2Pn As String
-        Dim a1str As String, a2str As String
 
         'メインモードが通常（非表示でもソートへ制御を渡す）
         If Not bNowSorting Then
             DataGridView1_Sort_Start()
         End If
+
+        e.SortResult = fnList_CompareCell(e.Column, e.RowIndex1, e.RowIndex2)
+
+        ' Equal values fall back to column 0. A row whose column 0 is Nothing sorts after one that
+        ' has a value.
+        If e.SortResult = 0 Then
+            Dim s1Serial As String = DataGridView1.Rows(e.RowIndex1).Cells(0).Value
+            Dim s2Serial As String = DataGridView1.Rows(e.RowIndex2).Cells(0).Value
+            If s1Serial Is Nothing Or s2Serial Is Nothing Then
+                If s1Serial Is Nothing And s2Serial Is Nothing Then
+                    e.SortResult = 0
+                ElseIf s1Serial Is Nothing And Not s2Serial Is Nothing Then
+                    e.SortResult = 1
+                ElseIf Not s1Serial Is Nothing And s2Serial Is Nothing Then
+                    e.SortResult = -1
+                End If
+            Else
+
+                ' For checkbox columns the column 0 tie-break is inverted, unlike every other
+                ' column.
+                If Not TypeOf e.Column Is DataGridViewCheckBoxColumn Then
+                    e.SortResult = s1Serial.CompareTo(s2Serial)
+                Else
+                    e.SortResult = s1Serial.CompareTo(s2Serial) * -1
+                End If
+
+            End If
+        End If
+        ' Without Handled the grid would ignore SortResult and use its own comparison.
+        e.Handled = True
+
+    End Sub
+
+    '--------------------------------------------------
+    'ソート時のセル比較（列見出しクリックのソートと複数キーソートで共用）
+    '戻り値：r1 の行が前なら負、後なら正、同じなら 0（No.での比較はしない）
+    '--------------------------------------------------
+    Public Function fnList_CompareCell(ByVal col As DataGridViewColumn, ByVal r1 As Integer, ByVal r2 As Integer) As Integer
+        Dim s1 As String, s2 As String, s1Pn As String, s2Pn As String
+        Dim a1str As String, a2str As String
+        'SortCompare の引数と同じ形にして比較する
+        Dim e As New DataGridViewSortCompareEventArgs(col, DataGridView1(col.Index, r1).Value, DataGridView1(col.Index, r2).Value, r1, r2)
 
         If e.CellValue1 Is Nothing Then
             s1 = ""
@@ -141,35 +181,50 @@ Partial Public Class Form1
                 End If
             End If
         End If
-        ' Equal values fall back to column 0. A row whose column 0 is Nothing sorts after one that
-        ' has a value.
-        If e.SortResult = 0 Then
-            Dim s1Serial As String = DataGridView1.Rows(e.RowIndex1).Cells(0).Value
-            Dim s2Serial As String = DataGridView1.Rows(e.RowIndex2).Cells(0).Value
-            If s1Serial Is Nothing Or s2Serial Is Nothing Then
-                If s1Serial Is Nothing And s2Serial Is Nothing Then
-                    e.SortResult = 0
-                ElseIf s1Serial Is Nothing And Not s2Serial Is Nothing Then
-                    e.SortResult = 1
-                ElseIf Not s1Serial Is Nothing And s2Serial Is Nothing Then
-                    e.SortResult = -1
-                End If
+        Return e.SortResult
+
+    End Function
+
+    '--------------------------------------------------
+    '複数キーソート（FormSort）の行の比較
+    'キーを順に fnList_CompareCell で比べ、降順のキーは結果を反転する
+    '非表示行は昇順・降順にかかわらず表示行の後、全キーが同じなら No. の昇順（Nothing は後）
+    '--------------------------------------------------
+    Public Function fnList_CompareKeys(ByVal sKeyName() As String, ByVal bKeyDesc() As Boolean, ByVal r1 As Integer, ByVal r2 As Integer) As Integer
+        Dim iKey As Integer
+        Dim iResult As Integer
+
+        If DataGridView1.Rows(r1).Visible <> DataGridView1.Rows(r2).Visible Then
+            If DataGridView1.Rows(r1).Visible Then
+                Return -1
             Else
-
-                ' For checkbox columns the column 0 tie-break is inverted, unlike every other
-                ' column.
-                If Not TypeOf e.Column Is DataGridViewCheckBoxColumn Then
-                    e.SortResult = s1Serial.CompareTo(s2Serial)
-                Else
-                    e.SortResult = s1Serial.CompareTo(s2Serial) * -1
-                End If
-
+                Return 1
             End If
         End If
-        ' Without Handled the grid would ignore SortResult and use its own comparison.
-        e.Handled = True
 
-    End Sub
+        For iKey = 0 To sKeyName.Length - 1
+            iResult = fnList_CompareCell(DataGridView1.Columns(sKeyName(iKey)), r1, r2)
+            If bKeyDesc(iKey) Then
+                iResult = -iResult
+            End If
+            If iResult <> 0 Then
+                Return iResult
+            End If
+        Next
+
+        Dim s1Serial As String = DataGridView1.Rows(r1).Cells(0).Value
+        Dim s2Serial As String = DataGridView1.Rows(r2).Cells(0).Value
+        If s1Serial Is Nothing Then
+            If s2Serial Is Nothing Then
+                Return 0
+            End If
+            Return 1
+        ElseIf s2Serial Is Nothing Then
+            Return -1
+        End If
+        Return s1Serial.CompareTo(s2Serial)
+
+    End Function
 
     ''' <summary>
     ''' Builds a sort key of group code plus the original number. Publication type sets the group,
