@@ -11,9 +11,11 @@ Public Class FormSort
         ComboBoxDir3.SelectedIndex = 0
     End Sub
 
-    '項目設定で列が変わることがあるので、アクティブになる度に列の一覧を作り直す
-    Private Sub FormSort_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-        subSort_SetColList()
+    '項目設定で列が変わることがあるので、表示とアクティブになる度に列の一覧を作り直す
+    Private Sub FormSort_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated, Me.VisibleChanged
+        If Me.Visible Then
+            subSort_SetColList()
+        End If
     End Sub
 
     '--------------------------------------------------

@@ -75,7 +75,6 @@ Public Class SortOptionTests
                             GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.ButtonSort, {EventArgs.Empty})
                             fs = WindowsApplication1.My.MyProject.Forms.FormSort
                             Assert.True(fs.Visible)
-                            fs.subSort_SetColList()
                             fs.ComboBoxKey1.SelectedIndex = fs.ComboBoxKey1.Items.IndexOf(f.DataGridView1.Columns("要否").HeaderText)
                             fs.ComboBoxKey2.SelectedIndex = fs.ComboBoxKey2.Items.IndexOf("T")
                             fs.ComboBoxDir2.SelectedIndex = 1
