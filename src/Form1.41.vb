@@ -362,7 +362,8 @@ Partial Public Class Form1
             RichTextBox1.SelectionLength = 0
             ' Find returns -1 and leaves the selection alone on a miss. Because the selection was
             ' cleared just above, SelectionLength > 0 means a hit.
-            RichTextBox1.Find(aJumpWord(i), 0, RichTextBoxFinds.None)
+            iStartS = RichTextBox1.Find(aJumpWord(i), 0, RichTextBoxFinds.None)
+            If iStartS >= 0 Then RichTextBox1.Select(iStartS, Len(aJumpWord(i))) 'Findが選択しない環境(Mono)でも選択する
             If RichTextBox1.SelectionLength > 0 Then
                 iStartS = RichTextBox1.SelectionStart
                 iLenS = RichTextBox1.SelectionLength
@@ -468,7 +469,8 @@ Partial Public Class Form1
         For i = 0 To aJumpWord.Count - 1
             RichTextBox1.SelectionStart = 0
             RichTextBox1.SelectionLength = 0
-            RichTextBox1.Find(aJumpWord(i), 0, RichTextBoxFinds.None)
+            Dim iHit As Integer = RichTextBox1.Find(aJumpWord(i), 0, RichTextBoxFinds.None)
+            If iHit >= 0 Then RichTextBox1.Select(iHit, Len(aJumpWord(i))) 'Findが選択しない環境(Mono)でも選択する
             If RichTextBox1.SelectionLength > 0 Then
                 result = True
                 ' Ends the loop after the first hit, as in subFindJump.

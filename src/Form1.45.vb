@@ -345,20 +345,163 @@ Partial Public Class Form1
     End Sub
 
 
+    ''' <summary>
+    ''' 前(aDir=1)/次(aDir=0)の検出箇所へ移動する。語の分け方と検索モードは subFindWord_First と同じ。
+    ''' 端に達したら反対側の端へ回り込む（位置は 1 または検出数になる）。
+    ''' </summary>
     Public Sub subFindWord_Next(ByVal aWord As String, ByVal aDir As Integer, ByVal aOpt As Integer, ByVal RTBox As RichTextBox)
+        If iFindCount = 0 Then
+            DialogFindWord.Label1.Text = "≪該当なし≫"
+            Exit Sub
+        End If
+
+        Dim arrWordMain As String() = Split(sFindWord, " ")
+        If (aOpt And 2) = 2 Then ReDim Preserve arrWordMain(0) '複合語は１語目のみ(２語目はCompEngが見る)
+        If (aOpt And 4) = 4 Then arrWordMain = New String() {sFindWord} '空白含む検索は全体で１語
+
+        Dim iHitPos As Integer = -1
+        Dim iHitLen As Integer = 0
+        Dim bWrap As Boolean
+        RichTextBox123_AutoSelect_Stop()
+        ' 一巡目は現在位置の後ろ/手前を探し、なければ二巡目で端から探す（回り込み）
+        For iPass As Integer = 0 To 1
+            bWrap = (iPass = 1)
+            For Each sFind As String In arrWordMain
+                If sFind = "" Then Continue For
+                Dim iPos As Integer = -1
+                Dim iLen As Integer = Len(sFind)
+                If (aOpt And 3) = 0 Then
+                    If aDir = 0 Then
+                        Dim iFrom As Integer = If(bWrap, 0, iFindStart)
+                        If iFrom < RTBox.TextLength Then iPos = RTBox.Find(sFind, iFrom, RichTextBoxFinds.None)
+                    Else
+                        Dim iTo As Integer = If(bWrap, RTBox.TextLength, iFindSelectedStart)
+                        If iTo > 0 Then iPos = RTBox.Find(sFind, 0, iTo, RichTextBoxFinds.Reverse)
+                    End If
+                ElseIf (aOpt And 3) = 1 Then
+                    If aDir = 0 Then
+                        iPos = fFindWord_CompPicNo(sFind, If(bWrap, 0, iFindSelectedStart), 0)
+                    Else
+                        iPos = fFindWord_CompPicNo(sFind, If(bWrap, RichTextBox1.TextLength, iFindSelectedStart), 1)
+                    End If
+                Else
+                    If aDir = 0 Then
+                        iPos = fFindWord_CompEng(sFindWord, If(bWrap, 0, iFindSelectedStart), 0)
+                    Else
+                        iPos = fFindWord_CompEng(sFindWord, If(bWrap, RichTextBox1.TextLength, iFindSelectedStart), 1)
+                    End If
+                    iLen = RichTextBox1.SelectionLength '複合語は１語目から２語目の終わりまで
+                End If
+                ' 検出は開始位置 > 0 のみ（subFindWord_First と同じ）。次は最も近い後ろ、前は最も近い手前を採る
+                If iPos > 0 Then
+                    If iHitPos < 0 Or (aDir = 0 And iPos < iHitPos) Or (aDir = 1 And iPos > iHitPos) Then
+                        iHitPos = iPos
+                        iHitLen = iLen
+                    End If
+                End If
+            Next
+            If iHitPos > 0 Then Exit For
+        Next
+
+        If iHitPos > 0 Then
+            If bWrap Then
+                iFindPosNo = If(aDir = 0, 1, iFindCount)
+            Else
+                iFindPosNo = If(aDir = 0, iFindPosNo + 1, iFindPosNo - 1)
+            End If
+            iFindSelectedStart = iHitPos
+            iFindSelectedLen = iHitLen
+            iFindStart = iHitPos + iHitLen
+            RTBox.Select(iFindSelectedStart, iFindSelectedLen)
+        End If
+        RichTextBox123_AutoSelect_Restart()
+        RTBox.ScrollToCaret()
+        subCntr_SetFocus(1)
+
+        DialogFindWord.Label1.Text = "≪検出≫( " & iFindPosNo.ToString & " / " & iFindCount.ToString & ")" & vbCrLf & sMsgDetail
     End Sub
 
+    ''' <summary>
+    ''' 検索モードの切替(ラジオボタン)。次のクリックで新しいモードの subFindWord_First から検索し直す。
+    ''' </summary>
     Public Sub subFindWord_Change()
+        subFindWord_Reset()
     End Sub
 
+    ''' <summary>
+    ''' 検索の終了(Cancel/閉じる)。検索の黄色を消して、ハイライトとマーキングの表示に戻す。
+    ''' </summary>
     Public Sub subFindWord_Cancel()
+        If sFindWord <> "" And iMainMode1 <> STATE90_Exit And sRich1_Colored_HLightAndMark <> "" Then
+            subReDrawRich1Colored2Mark()
+        End If
+        subFindWord_Reset()
+        bTxtSel = True
+        Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
 
+    ''' <summary>
+    ''' 図番号の検索(全文)。sWord の直後が数字のものは除外する（「図１」で「図１０」は除外）。
+    ''' iDir=0 は iStart より後ろの最初、iDir=1 は iStart より手前の最後の位置を返し、その箇所を選択する。なければ -1。
+    ''' </summary>
     Public Function fFindWord_CompPicNo(ByVal sWord As String, ByVal iStart As Integer, ByVal iDir As Integer) As Integer
-        Return -1
+        Dim sText As String = RichTextBox1.Text
+        Dim sNumber As String = "0123456789０１２３４５６７８９"
+        Dim iRtn As Integer = -1
+        Dim i As Integer
+
+        If sWord = "" Then Return -1
+        If iDir = 0 And iStart >= sText.Length Then Return -1
+        ' 漢数字の図番号(図三、第三図)では、直後の漢数字も番号の続きとみなす
+        If sWord.IndexOfAny("〇一二三四五六七八九十".ToCharArray) >= 0 Then sNumber = sNumber & "〇一二三四五六七八九十"
+
+        i = sText.IndexOf(sWord, 0, StringComparison.OrdinalIgnoreCase)
+        Do While i >= 0
+            If iDir = 1 And i >= iStart Then Exit Do
+            If i + sWord.Length >= sText.Length OrElse sNumber.IndexOf(sText.Chars(i + sWord.Length)) < 0 Then
+                If iDir = 0 And i > iStart Then
+                    iRtn = i
+                    Exit Do
+                ElseIf iDir = 1 Then
+                    iRtn = i
+                End If
+            End If
+            If i + 1 >= sText.Length Then Exit Do
+            i = sText.IndexOf(sWord, i + 1, StringComparison.OrdinalIgnoreCase)
+        Loop
+
+        If iRtn >= 0 Then RichTextBox1.Select(iRtn, sWord.Length)
+        Return iRtn
     End Function
 
+    ''' <summary>
+    ''' 複合語の検索(全文)。１語目が語頭にあり、その後ろ３語以内に２語目が語頭で続く箇所（近傍内[順w３]）。
+    ''' 語の区切りは空白・全角空白・改行。大文字小文字は区別しない。
+    ''' iDir=0 は iStart より後ろの最初、iDir=1 は iStart より手前の最後の位置(１語目)を返し、
+    ''' １語目から２語目の終わりまでを選択する。なければ -1。
+    ''' </summary>
     Public Function fFindWord_CompEng(ByVal sWords As String, ByVal iStart As Integer, ByVal iDir As Integer) As Integer
-        Return -1
+        Dim arrWord As String() = Split(sWords, " ")
+        Dim sText As String = RichTextBox1.Text
+        Dim oRegex As New System.Text.RegularExpressions.Regex("(?<!\S)" & System.Text.RegularExpressions.Regex.Escape(arrWord(0)) & "\S*(?:\s+\S+){0,3}?\s+" & System.Text.RegularExpressions.Regex.Escape(arrWord(1)), System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+        Dim oMatch As System.Text.RegularExpressions.Match
+        Dim oFound As System.Text.RegularExpressions.Match = Nothing
+
+        If iDir = 0 Then
+            If iStart + 1 <= sText.Length Then
+                oMatch = oRegex.Match(sText, iStart + 1)
+                If oMatch.Success Then oFound = oMatch
+            End If
+        Else
+            oMatch = oRegex.Match(sText, 0)
+            Do While oMatch.Success AndAlso oMatch.Index < iStart
+                oFound = oMatch
+                oMatch = oRegex.Match(sText, oMatch.Index + 1)
+            Loop
+        End If
+
+        If oFound Is Nothing Then Return -1
+        RichTextBox1.Select(oFound.Index, oFound.Length)
+        Return oFound.Index
     End Function
 End Class
