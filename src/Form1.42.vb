@@ -46,11 +46,11 @@ Partial Public Class Form1
         RichTextBox3.Rtf = sRich3_Colored_Orginal
 
         aFontNEW = New Font(RichTextBox1.Font.FontFamily, iTXTSize, RichTextBox1.Font.Style)
-        RichTextBox1.Font = aFontNEW : aFontNEW.Dispose()
+        RichTextBox1.Font = aFontNEW '表示に使われ続けるフォントはDisposeしない
         aFontNEW = New Font(RichTextBox2.Font.FontFamily, iTXTSize, RichTextBox2.Font.Style)
-        RichTextBox2.Font = aFontNEW : aFontNEW.Dispose()
+        RichTextBox2.Font = aFontNEW
         aFontNEW = New Font(RichTextBox3.Font.FontFamily, iTXTSize, RichTextBox3.Font.Style)
-        RichTextBox3.Font = aFontNEW : aFontNEW.Dispose()
+        RichTextBox3.Font = aFontNEW
 
         If MenuT_Zenki_ToolStripMenuItem1.Checked Then subTxtF_Zenki_On() Else subTxtF_Zenki_Off()
         If MenuT_Juuzoku_ToolStripMenuItem1.Checked = False Then

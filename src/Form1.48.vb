@@ -206,8 +206,7 @@ Partial Public Class Form1
         ' otherwise this box keeps its own settings and AutoWordSelection is not touched here.
         If RichTextBox1.IsHandleCreated = True Then
             Dim RichTextBoxDef As New Font(RichTextBox1.Font.FontFamily, RichTextBox1.Font.Size, RichTextBox1.Font.Style)
-            RichTextBox2.Font = RichTextBoxDef
-            RichTextBoxDef.Dispose()
+            RichTextBox2.Font = RichTextBoxDef '表示に使われ続けるフォントはDisposeしない
             '行間の幅を制御する
             subTxt_LineSpace()
             '［右クリック］時にテキストマークされる挙動を改めることが出来ない為、オートセレクト機能を強制的に無効化する
@@ -217,8 +216,7 @@ Partial Public Class Form1
     Private Sub RichTextBox3_HandleCreated(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox3.HandleCreated
         If RichTextBox1.IsHandleCreated = True Then
             Dim RichTextBoxDef As New Font(RichTextBox1.Font.FontFamily, RichTextBox1.Font.Size, RichTextBox1.Font.Style)
-            RichTextBox3.Font = RichTextBoxDef
-            RichTextBoxDef.Dispose()
+            RichTextBox3.Font = RichTextBoxDef '表示に使われ続けるフォントはDisposeしない
             '行間の幅を制御する
             subTxt_LineSpace()
             '［右クリック］時にテキストマークされる挙動を改めることが出来ない為、オートセレクト機能を強制的に無効化する

@@ -417,8 +417,7 @@ Partial Public Class Form1
         End If
 
         aFont = New Font(RichTextBox1.Font.FontFamily, MOJISIZE, RichTextBox1.Font.Style)
-        RichTextBox1.Font = aFont
-        aFont.Dispose()
+        RichTextBox1.Font = aFont '表示中の文字に使われ続けるのでDisposeしない(Monoでは文字の配置に使う)
 
         '各ディレクトリの設定
         sGazDirPar = sDir_Default
