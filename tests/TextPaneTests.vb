@@ -21,6 +21,7 @@ Public Class TextPaneTests
     ''' and the code's RTF snapshots are made of it in a form Mono reads (\uN).
     ''' </summary>
     Private Sub ShowDoc(Optional setup As Action = Nothing)
+        Done()
         f = TestApp.Start("text")
         If setup IsNot Nothing Then setup()
         Dim given(2) As String
@@ -44,6 +45,15 @@ Public Class TextPaneTests
                         f.TabControl1Text.SelectedIndex = 1
                         f.TabControl1Text.SelectedIndex = 0
                     End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Closes the program. Form7Marker keeps the Form1 it was given in a module field, which a new
+    ''' Form1's constructor would reach (highlight check box -> subDrawAllMark), so it is dropped.
+    ''' </summary>
+    Private Sub Done()
+        TestApp.Close()
+        TestApp.Run(Sub() oForm1 = Nothing)
     End Sub
 
     Private Shared Function ToRtf(text As String) As String
@@ -130,7 +140,7 @@ Public Class TextPaneTests
             Assert.Equal({"図１", ""}, history.Take(2))
             Assert.Empty(TestApp.Messages)
         Finally
-            TestApp.Close()
+            Done()
         End Try
     End Sub
 
@@ -178,7 +188,7 @@ Public Class TextPaneTests
             Assert.Equal(s + 17, TestApp.Get(Function() f.fFindWord_CompPicNo("図1", 0, 0)))
             Assert.Empty(TestApp.Messages)
         Finally
-            TestApp.Close()
+            Done()
         End Try
     End Sub
 
@@ -197,7 +207,7 @@ Public Class TextPaneTests
             Assert.Equal({"請求の範囲", "詳細な説明", "発明が解決しようとする課題", "発明を実施するための形態", "発明の効果", "図面の簡単な説明", "補正書"}, found)
             Assert.Empty(TestApp.Messages)
         Finally
-            TestApp.Close()
+            Done()
         End Try
     End Sub
 
@@ -217,7 +227,7 @@ Public Class TextPaneTests
                          TestApp.Get(Function() Clipboard.GetText()).Replace(vbCrLf, vbLf))
             Assert.Equal(at & ":", Selected())
         Finally
-            TestApp.Close()
+            Done()
         End Try
     End Sub
 
@@ -225,15 +235,15 @@ Public Class TextPaneTests
     Public Sub SelectedFigureNameShowsThatDrawing()
         ShowDoc()
         Try
-            Dim at = Text1.IndexOf("図２は")
+            Dim at = Text1.IndexOf("図１】は")
             TestApp.Run(Sub()
                             f.RichTextBox1.Select(at, 3)
                             f.MenuT_DispPic_ToolStripMenuItem.PerformClick()
                         End Sub)
-            Assert.StartsWith("[2/2] 【図２】", TestApp.Get(Function() f.LabelPicName.Text))
+            Assert.StartsWith("[1/2] 【図１】", TestApp.Get(Function() f.LabelPicName.Text))
             Assert.Empty(TestApp.Messages)
         Finally
-            TestApp.Close()
+            Done()
         End Try
     End Sub
 
@@ -258,7 +268,7 @@ Public Class TextPaneTests
         TestApp.Run(Sub() f.ContextMenuTxt.Show(f, Point.Empty))
         Assert.False(TestApp.Get(Function() f.MenuT_Jump_ToolStripMenuItem.Available))
         TestApp.Run(Sub() f.ContextMenuTxt.Close())
-        TestApp.Close()
+        Done()
         Assert.Contains("設定は次公報から反映されます", Assert.Single(TestApp.Messages))
         Dim cfg As New XmlDocument
         cfg.Load(TestApp.ExeDir & "config.xml")
@@ -304,7 +314,7 @@ Public Class TextPaneTests
                          TestApp.Get(Function() f.sToolTipText).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Take(3))
             Assert.Empty(TestApp.Messages)
         Finally
-            TestApp.Close()
+            Done()
         End Try
     End Sub
 
@@ -364,7 +374,7 @@ Public Class TextPaneTests
             Assert.Empty(Marks())
             Assert.Empty(TestApp.Messages)
         Finally
-            TestApp.Close()
+            Done()
         End Try
     End Sub
 
@@ -395,7 +405,7 @@ Public Class TextPaneTests
             Assert.Contains(TestApp.Messages, Function(m) m.Contains("登録できるマークは30個までです"))
             Assert.Equal(30, TestApp.Get(Function() iMarkedCount))
         Finally
-            TestApp.Close()
+            Done()
         End Try
     End Sub
 End Class
