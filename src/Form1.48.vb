@@ -207,7 +207,6 @@ Partial Public Class Form1
         If RichTextBox1.IsHandleCreated = True Then
             Dim RichTextBoxDef As New Font(RichTextBox1.Font.FontFamily, RichTextBox1.Font.Size, RichTextBox1.Font.Style)
             RichTextBox2.Font = RichTextBoxDef
-            RichTextBoxDef.Dispose()
             '行間の幅を制御する
             subTxt_LineSpace()
             '［右クリック］時にテキストマークされる挙動を改めることが出来ない為、オートセレクト機能を強制的に無効化する
@@ -218,7 +217,6 @@ Partial Public Class Form1
         If RichTextBox1.IsHandleCreated = True Then
             Dim RichTextBoxDef As New Font(RichTextBox1.Font.FontFamily, RichTextBox1.Font.Size, RichTextBox1.Font.Style)
             RichTextBox3.Font = RichTextBoxDef
-            RichTextBoxDef.Dispose()
             '行間の幅を制御する
             subTxt_LineSpace()
             '［右クリック］時にテキストマークされる挙動を改めることが出来ない為、オートセレクト機能を強制的に無効化する

@@ -418,7 +418,6 @@ Partial Public Class Form1
 
         aFont = New Font(RichTextBox1.Font.FontFamily, MOJISIZE, RichTextBox1.Font.Style)
         RichTextBox1.Font = aFont
-        aFont.Dispose()
 
         '各ディレクトリの設定
         sGazDirPar = sDir_Default
