@@ -622,7 +622,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private WithEvents tm1 As Timer
+    Private WithEvents tm1 As New Timer
     Private Sub WebBrowserLeft_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowserLeft.DocumentCompleted
 
         '処理待たせる
@@ -657,7 +657,7 @@ Partial Public Class Form1
 
     'ほとんどの場合、右側は最後に読みこんでいるので描画できているが、先に右だけページ移動すると
     'フォーカスがそちらに移ってしまう事がある事への対処
-    Private WithEvents tm2 As Timer
+    Private WithEvents tm2 As New Timer
     Private Sub WebBrowserRight_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowserRight.DocumentCompleted
 
         '処理待たせる
@@ -869,8 +869,9 @@ Partial Public Class Form1
             WebBrowserLeft.Dock = DockStyle.Fill
             WebBrowserLeft.Visible = True
             ' The left viewer opens the file shown on the right. LocalPath drops any fragment, so
-            ' it opens without page options. WebBrowserRight.Url must already be set.
-            WebBrowserLeft.Navigate(New Uri(WebBrowserRight.Url.LocalPath))
+            ' it opens without page options. Until the right viewer has a Url, the file it was
+            ' given (sCurTxtFile) is used.
+            WebBrowserLeft.Navigate(New Uri(If(WebBrowserRight.Url, New Uri(sCurTxtFile)).LocalPath))
         Else
             TabControl1Text.Visible = True
             WebBrowserLeft.Visible = False

@@ -4,7 +4,7 @@ Partial Public Class Form1
 #Region "旧版全局变量＆参数"
 
 #Region "Pic用"
-    Dim iBaseSizeH As Integer
+    Dim iBaseSizeH As Integer = 100
     Dim sCurPicFile As String
     Dim sCurPicSort As String
     Dim iModePicWideThum As Integer

@@ -20,7 +20,7 @@ Partial Public Class Form1
     Dim iTxtPic_ChartCount As Integer
     Dim sTxtPic_ChartName() As String
     Dim iTxtPic_ChartNo() As Integer
-    Dim iBaseSizeW As Integer
+    Dim iBaseSizeW As Integer = 100
     Dim iPicWideVId As Integer                            'ワイド表示時の図の有効ID番号
     Dim iPicOrgCount As Integer
     Dim LockTiff As New Object

@@ -79,8 +79,8 @@ Partial Public Class Form1
         Else
             '画像クリップボードコピー
             Try
-                'クリップボードにコピーする
-                Clipboard.SetImage(pagbmpOld)
+                'クリップボードにコピーする(クリップボードが画像を保持する環境(Mono)もあるので、破棄しない複製を渡す)
+                Clipboard.SetImage(New Bitmap(pagbmpOld))
             Catch ex As Exception
                 MsgBox("クリップボードへのコピー失敗しました。", MsgBoxStyle.MsgBoxSetForeground)
             End Try
