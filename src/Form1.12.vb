@@ -8,10 +8,10 @@ Partial Public Class Form1
     Dim sCurPicFile As String
     Dim sCurPicSort As String
     Dim iModePicWideThum As Integer
-    Dim iPicWideNum As Integer
+    Friend iPicWideNum As Integer
     Dim iPicCount As Integer
     Dim iPicRot() As Byte
-    Dim iPicThumCount As Integer
+    Friend iPicThumCount As Integer
     Dim iPicThumPage As Integer
     Dim iPicThumStart, iPicThumLast, iPicRowCount As Integer
     Dim sList_ColJun() As String

@@ -4,8 +4,8 @@ Option Explicit On
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Dim iTxtPat_ClaimCount As Int32
-    Dim sTxtPat_Claim() As String
+    Friend iTxtPat_ClaimCount As Int32
+    Friend sTxtPat_Claim() As String
     Dim sTxtPat_Abstract As String
 
     Dim sTxtPat_Sort As String
