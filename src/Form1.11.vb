@@ -205,7 +205,7 @@ Partial Public Class Form1
     '-----------------------------------------------
     'メインKeyPreview設定
     '-----------------------------------------------
-    Private Sub Form1_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
+    Private Sub Form1_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles MyBase.PreviewKeyDown
         If e.KeyCode = Keys.Escape Then
             subCntr_Key_EscapeKey()
         ElseIf e.KeyCode = Keys.Tab Then
@@ -631,6 +631,10 @@ Partial Public Class Form1
                 ElseIf DataGridView1.Columns(DataGridView1.CurrentCell.ColumnIndex).HeaderText = "要否" Then
                     ' A new menu is built on every press from the first iList_MenuPopCount entries
                     ' of sList_MenuPopItem; a count of 0 shows an empty menu.
+                    '要否メニューはコード一時ファイル(PupUpTextBox行)の値で上書きする
+                    Dim sPop(-1) As String
+                    Call subSetPopupMenu(sPop)
+                    Call fc_SetPopupData(sPop, sPop.Count)
                     aMenu = New System.Windows.Forms.ContextMenuStrip
                     aItems = Nothing
                     For i = 0 To iList_MenuPopCount - 1

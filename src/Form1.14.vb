@@ -3,8 +3,8 @@ Partial Public Class Form1
 
 #Region "変数"
     'リスト
-    Private ReadOnly COLOR_FAM_MAN As Color 'ファミリ変更あり
-    Private ReadOnly COLOR_FAM_CPY As Color '他通番コピー
+    Private ReadOnly COLOR_FAM_MAN As Color = Color.Black 'ファミリ変更あり
+    Private ReadOnly COLOR_FAM_CPY As Color = Color.Blue '他通番コピー
 
     '以下はサブルーチン内での列ズレの無いようにするための変数
 

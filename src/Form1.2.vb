@@ -478,7 +478,7 @@ Partial Public Class Form1
         Dim sWorkData As String
         Dim sWkCol As String = ""
         Dim cSkip() As String = New String() {"チェック", "メモ", "コード", "要否"}
-        Dim bSkip As String
+        Dim bSkip As Boolean
         Dim sLineData As String
         Dim sw As System.IO.StreamWriter
         Dim sWk As String

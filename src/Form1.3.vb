@@ -40,7 +40,7 @@ Partial Public Class Form1
     Dim sRecursionLimit As Integer
 
     '2016(H28)/02/16 [フィルタ]
-    Public oFilter() As FilterColumn                        ' フィルタ用内部テーブル
+    Public oFilter(-1) As FilterColumn                        ' フィルタ用内部テーブル
     Public Enum EnListXCol_NO
         FamilyNo = 4
         FileName = 5

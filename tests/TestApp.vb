@@ -41,7 +41,8 @@ Public Module TestApp
             If f.GetType().Name.Contains("MessageBox") AndAlso f.Visible Then
                 Dim texts = f.Controls.Cast(Of Control).Where(Function(c) Not TypeOf c Is Button).Select(Function(c) c.Text)
                 SyncLock Messages
-                    Messages.Add(String.Join(" ", texts) & " " & f.Text)
+                    Dim fi = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    Messages.Add(String.Join(" ", texts) & " " & f.Text & If(fi Is Nothing, "", " [" & CStr(fi.GetValue(f)) & "]"))
                 End SyncLock
                 Dim buttons = f.Controls.OfType(Of Button)().ToList()
                 Dim b = buttons.FirstOrDefault(Function(x) Answer IsNot Nothing AndAlso x.Text.Contains(Answer))
