@@ -4,14 +4,14 @@ Partial Public Class Form1
 #Region "旧版全局变量＆参数"
 
 #Region "Pic用"
-    Dim iBaseSizeH As Integer
+    Dim iBaseSizeH As Integer = 100
     Dim sCurPicFile As String
     Dim sCurPicSort As String
     Dim iModePicWideThum As Integer
-    Dim iPicWideNum As Integer
+    Friend iPicWideNum As Integer
     Dim iPicCount As Integer
     Dim iPicRot() As Byte
-    Dim iPicThumCount As Integer
+    Friend iPicThumCount As Integer
     Dim iPicThumPage As Integer
     Dim iPicThumStart, iPicThumLast, iPicRowCount As Integer
     Dim sList_ColJun() As String
