@@ -133,7 +133,7 @@ Public Class EditFilterTests
             Assert.Equal("[A]", TestApp.Get(Function() f.DataGridView1(ColOf(f, "コード_G1"), 0).Value))
             Assert.Empty(TestApp.Messages)
         Finally
-            TestApp.Run(Sub() Application.OpenForms.OfType(Of Form4CodeWrt)().Single().Close())   'its owner goes with Form1
+            TestApp.Run(Sub() Array.ForEach(Application.OpenForms.OfType(Of Form4CodeWrt)().ToArray(), Sub(w) w.Close()))   'its owner goes with Form1
             TestApp.Close()
         End Try
     End Sub
@@ -182,7 +182,7 @@ Public Class EditFilterTests
             Assert.Equal(0, TestApp.Get(Function() f.iPreFocus))
             TestApp.Run(Sub() Raise(f.DataGridView1, "OnPreviewKeyDown", New PreviewKeyDownEventArgs(Keys.Tab)))
             Assert.Equal(1, TestApp.Get(Function() f.iPreFocus))     '0001 is a PDF: the left viewer
-            TestApp.Run(Sub() Raise(f, "OnPreviewKeyDown", New PreviewKeyDownEventArgs(Keys.Tab Or Keys.Shift)))
+            TestApp.Run(Sub() Raise(f, "OnPreviewKeyDown", New PreviewKeyDownEventArgs(Keys.Tab Or Keys.Shift)))   'the form's own (Form1_PreviewKeyDown)
             Assert.Equal(0, TestApp.Get(Function() f.iPreFocus))
             Assert.True(TestApp.Get(Function() f.DataGridView1.Focused))
         Finally
