@@ -30,7 +30,7 @@ Partial Public Class Form1
     Public iMainMode1 As Integer ' //スレッド多重起動制限   1...処理中 ..20140111
 
     'V44zj
-    Private sCntr_DirLstIn As String ' 設定 Lst
+    Public sCntr_DirLstIn As String ' 設定 Lst
     Private sCntr_DirCsvOut As String ' 設定 Lst
 
     'TRV 20150107
