@@ -14,10 +14,10 @@ Partial Public Class Form1
     ''' A value of 2 greys the text in the checkbox, choice, code and memo columns.
     ''' </summary>
     Public iList_FamilyInfo As Integer                          'ファミリ情報の有無
-    Private ReadOnly COLOR_FAM_EMP As Color                     'ファミリ情報なしの場合のカラー
+    Private ReadOnly COLOR_FAM_EMP As Color = Color.Gray        'ファミリ情報なしの場合のカラー
 
-    Private ReadOnly COLOR_UMEMO_RW As Color
-    Private ReadOnly COLOR_UMEMO_RONLY As Color
+    Private ReadOnly COLOR_UMEMO_RW As Color = Color.LightYellow       'ユーザ欄（書き込み可）
+    Private ReadOnly COLOR_UMEMO_RONLY As Color = Color.LightGray      'ユーザ欄（書き込み禁止）
 
     Private Const COL_UMEMO_TIP As String = "ユーザメモ" + vbCrLf + "(最大100文字、改行不可)"
     Private Const COL_UMEMO As String = "ユーザメモ"
