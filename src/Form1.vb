@@ -72,9 +72,7 @@ Partial Public Class Form1
             End
         End If
         ' All data folders sit under the folder of the executable, not the working directory.
-        ' Mono gives "/x/y": the folder is kept with "\" like on Windows, so the "\" joins and
-        ' cuts below hold (files are found through MONO_IOMAP=all).
-        sCurDir = Replace(My.Application.Info.DirectoryPath.ToString, "/", "\") '実行ファイル名所在のあるディレクトリ
+        sCurDir = My.Application.Info.DirectoryPath.ToString '実行ファイル名所在のあるディレクトリ
         ' The trailing backslash lets the subfolder names below be appended directly, e.g.
         ' "C:\App" gives "C:\App\pdf\".
         sGazDirPar = sCurDir & "\"
