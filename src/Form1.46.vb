@@ -251,7 +251,7 @@ Partial Public Class Form1
         Dim curStrm As IO.StreamReader
 
         ' Both px_All and px_Xml read the .gxml file, not a file named after the sort.
-        curStrm = New IO.StreamReader(sCurTxtFile & ".gxml", System.Text.Encoding.GetEncoding("EUC-JP"))
+        curStrm = New IO.StreamReader(sCurTxtFile & ".gxml", System.Text.Encoding.GetEncoding("UTF-8"))
         sText = curStrm.ReadToEnd
 
 

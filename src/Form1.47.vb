@@ -117,7 +117,7 @@ Partial Public Class Form1
                     '●pa*_a*フォルダからGxmlを読込
                 ElseIf (sCurTxtSort = "px_All") Or (sCurTxtSort = "px_Xml") Then
                     If (IO.File.Exists(sCurTxtFile & ".gxml")) Then
-                        objReaderXml = New System.IO.StreamReader(sCurTxtFile & ".gxml", System.Text.Encoding.GetEncoding("EUC-JP"))
+                        objReaderXml = New System.IO.StreamReader(sCurTxtFile & ".gxml", System.Text.Encoding.GetEncoding("UTF-8"))
                         s = objReaderXml.ReadToEnd
                         objReaderXml.Close()
                     Else
@@ -500,14 +500,96 @@ Partial Public Class Form1
     End Sub
 
 
+    '書誌項目を一括で文献ファイルから設定する（iStartRow行からiCount行）
     Public Sub subList_SetShosiAll(ByVal iStartRow As Integer, ByVal iCount As Integer)
+        Dim iRow As Integer
+
+        If iStartRow < 0 Then iStartRow = 0
+        If iStartRow + iCount > DataGridView1.RowCount Then iCount = DataGridView1.RowCount - iStartRow
+
+        For iRow = iStartRow To iStartRow + iCount - 1
+            If bFcList_IsExistShosi(iRow) Then
+                bFcList_SetShosiOne(iRow)
+            End If
+        Next
     End Sub
 
+    '書誌項目を読める文献ファイル（txt/xml/gxml）があるか
     Public Function bFcList_IsExistShosi(ByVal iRow As Integer) As Boolean
+        Dim sCurSort As String
+        Dim sCurFile As String
+
+        Try
+            If iRow < 0 Or iRow > DataGridView1.RowCount - 1 Then Return False
+            If DataGridView1.Rows(iRow).Cells(2).Value & "" = "" Then Return False
+
+            sCurSort = DataGridView1.Rows(iRow).Cells(3).Value & ""
+            sCurFile = sGazDirTxt & DataGridView1.Rows(iRow).Cells(2).Value
+            If (sCurSort = "txt") Or (sCurSort = "xml") Then
+                Return IO.File.Exists(sCurFile & "." & sCurSort)
+            ElseIf (sCurSort = "px_All") Or (sCurSort = "px_Xml") Then
+                Return IO.File.Exists(sCurFile & ".gxml")
+            End If
+        Catch ex As Exception
+        End Try
         Return False
     End Function
 
+    '１行の書誌項目（*題名～*FT）を文献ファイルから設定する
     Public Function bFcList_SetShosiOne(ByVal iRow As Integer) As Boolean
-        Return False
+        Dim s As String = ""
+        Dim sCurSort As String = DataGridView1.Rows(iRow).Cells(3).Value & ""
+        Dim sCurFile As String = sGazDirTxt & DataGridView1.Rows(iRow).Cells(2).Value
+        Dim sXmlFile As String = DataGridView1.Rows(iRow).Cells(5).Value & ""
+        Dim objReader As System.IO.StreamReader
+        Dim iModeBefore As Integer
+        Dim bChanged As Boolean = False
+        Dim i As Integer
+
+        '前の文献の値を残さない（XmlToEcoはエラー時に値を残す）
+        sTxtPat_Title = "" : sTxtPat_PersonAp = "" : sTxtPat_DateAp = "" : sTxtPat_NumAp = ""
+        sTxtPat_RegNo = "" : sTxtPat_KouNo = "" : sTxtPat_RegDay = "" : sTxtPat_KouDay = ""
+        sTxtPat_IPC = "" : sTxtPat_FI = "" : sTxtPat_FTerm = ""
+
+        'txt/xmlはEUC-JP、gxmlはUTF-8（subCntr_CopyGaz1_XmlToGxmlの書き込み、表示と同じ）
+        If (sCurSort = "txt") Or (sCurSort = "xml") Then
+            objReader = New System.IO.StreamReader(sCurFile & "." & sCurSort, System.Text.Encoding.GetEncoding("EUC-JP"))
+            s = objReader.ReadToEnd
+            objReader.Close()
+        ElseIf (sCurSort = "px_All") Or (sCurSort = "px_Xml") Then
+            objReader = New System.IO.StreamReader(sCurFile & ".gxml", System.Text.Encoding.GetEncoding("UTF-8"))
+            s = objReader.ReadToEnd
+            objReader.Close()
+        End If
+        s = Replace(s, vbCrLf, vbLf)
+
+        If sCurSort = "txt" Then
+            subTxt_SgmlToEco(s, sXmlFile)
+        ElseIf sCurSort = "xml" Then
+            subTxt_XmlToEco(s, sXmlFile)
+        ElseIf (sCurSort = "px_All") Or (sCurSort = "px_Xml") Then
+            subTxt_GxmlToEco(s, sXmlFile)
+        End If
+
+        If sTxtPat_Title = "" And sTxtPat_NumAp = "" Then Return False
+
+        Dim iCol() As Integer = {9, 10, LIST_COL_SHUDAY, LIST_COL_SHUNO, LIST_COL_REGNO, 14, LIST_COL_REGDAY, 16, LIST_COL_IPC, LIST_COL_FI, LIST_COL_FT}
+        Dim sShosi() As String = {sTxtPat_Title, sTxtPat_PersonAp, sTxtPat_DateAp, sTxtPat_NumAp, sTxtPat_RegNo, sTxtPat_KouNo, sTxtPat_RegDay, sTxtPat_KouDay, sTxtPat_IPC, sTxtPat_FI, sTxtPat_FTerm}
+
+        '書き込み中は入力ウォッチ（ファミリへのコピー等）をしない
+        iModeBefore = iMainMode1
+        iMainMode1 = 30
+        For i = 0 To iCol.Count - 1
+            If DataGridView1.Rows(iRow).Cells(iCol(i)).Value & "" <> sShosi(i) Then
+                DataGridView1.Rows(iRow).Cells(iCol(i)).Value = sShosi(i)
+                bChanged = True
+            End If
+        Next
+        If bChanged Then
+            subList_ShosiColOne(iRow, True, False)
+        End If
+        iMainMode1 = iModeBefore
+
+        Return True
     End Function
 End Class

@@ -72,7 +72,9 @@ Partial Public Class Form1
             End
         End If
         ' All data folders sit under the folder of the executable, not the working directory.
-        sCurDir = My.Application.Info.DirectoryPath.ToString '実行ファイル名所在のあるディレクトリ
+        ' Mono gives "/x/y": after the root the folder is joined with "\" as on Windows, so the "\"
+        ' cuts below hold (files are found through MONO_IOMAP=all, and "/x\y" is still a file Uri).
+        sCurDir = Mid(My.Application.Info.DirectoryPath, 1, 1) & Replace(Mid(My.Application.Info.DirectoryPath, 2), "/", "\") '実行ファイル名所在のあるディレクトリ
         ' The trailing backslash lets the subfolder names below be appended directly, e.g.
         ' "C:\App" gives "C:\App\pdf\".
         sGazDirPar = sCurDir & "\"

@@ -36,29 +36,6 @@ Public Class DocumentTests
         TestApp.Pump(100)
     End Sub
 
-    ''' <summary>Answers the next file dialog with the path (Mono's dialog: its editable combo box and OK).</summary>
-    Private Sub AnswerFileDialog(path As String)
-        TestApp.Run(Sub()
-                        Dim t As New Timer With {.Interval = 100}
-                        AddHandler t.Tick, Sub()
-                                               For Each d As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                                   If d.Visible AndAlso d.Modal AndAlso d.AcceptButton IsNot Nothing Then
-                                                       Dim all As New List(Of Control)
-                                                       Dim walk As Action(Of Control) = Sub(c)
-                                                                                            all.Add(c)
-                                                                                            For Each k As Control In c.Controls : walk(k) : Next
-                                                                                        End Sub
-                                                       walk(d)
-                                                       t.Stop()
-                                                       all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
-                                                       d.AcceptButton.PerformClick()
-                                                   End If
-                                               Next
-                                           End Sub
-                        t.Start()
-                    End Sub)
-    End Sub
-
     <Fact>
     Public Sub SelectingARow_ShowsItsTextAndDrawings()
         f = TestApp.Start("docs")
@@ -115,7 +92,7 @@ Public Class DocumentTests
             ' Mono's clipboard gives no image back; asking it must not fail on a disposed image.
             ClickPicMenu(f.MenuP_CopyToBoard_ToolStripMenuItem)
             TestApp.Run(Sub() Clipboard.ContainsImage())
-            AnswerFileDialog(jpg)
+            TestApp.AnswerFileDialog(jpg)
             ClickPicMenu(f.MenuP_SaveJpg_ToolStripMenuItem)
             Using saved = Image.FromFile(jpg)
                 Assert.Equal(New Size(440, 320), saved.Size)

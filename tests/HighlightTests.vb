@@ -182,7 +182,7 @@ Public Class HighlightTests
     ''' A full-text filter with フィルタ検索語のハイライト表示 adds its words to slot 7 (keeping the slot's
     ''' colours and words) and its except-words to the erase list; the dialog shows them next time.
     ''' </summary>
-    <Fact(Skip:="its test document is not read by the XML converter (open)")>
+    <Fact>
     Public Sub FilterWordsLandInSlot7AndTheEraseList()
         Dim f = TestApp.Start("highlight")
         Try
