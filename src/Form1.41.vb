@@ -3,13 +3,14 @@ Imports System.Xml
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private sJump1() As String = {"【請求の範囲】"}
-    Private sJump2() As String = {"【発明の詳細な説明】", "【考案の詳細な説明】", "【詳細な説明】"}
-    Private sJump3() As String = {"【発明が解決しようとする課題】", "【考案が解決しようとする課題】"}
-    Private sJump4() As String = {"【発明を実施するための形態】", "【考案を実施するための形態】", "【発明を実施するための最良の形態】", "【考案を実施するための最良の形態】"}
-    Private sJump5() As String = {"【発明の効果】", "【考案の効果】"}
-    Private sJump6() As String = {"【図面の簡単な説明】"}
-    Private sJump7() As String = {"【補正書】"}
+    ' 見出し語は【を除く(subFindJump が語の手前5文字から【を探し、【】の中を選択する)
+    Private sJump1() As String = {"請求の範囲】"}
+    Private sJump2() As String = {"発明の詳細な説明】", "考案の詳細な説明】", "詳細な説明】"}
+    Private sJump3() As String = {"発明が解決しようとする課題】", "考案が解決しようとする課題】"}
+    Private sJump4() As String = {"発明を実施するための形態】", "考案を実施するための形態】", "発明を実施するための最良の形態】", "考案を実施するための最良の形態】"}
+    Private sJump5() As String = {"発明の効果】", "考案の効果】"}
+    Private sJump6() As String = {"図面の簡単な説明】"}
+    Private sJump7() As String = {"補正書】"}
 
     ''' <summary>
     ''' Fills the sTxtPat_* fields from gazette XML text. SelectSingleNode returns Nothing for a
