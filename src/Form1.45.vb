@@ -366,6 +366,8 @@ Partial Public Class Form1
         ' 一巡目は現在位置の後ろ/手前を探し、なければ二巡目で端から探す（回り込み）
         For iPass As Integer = 0 To 1
             bWrap = (iPass = 1)
+            '図番号・複合語の検索開始位置（回り込みでは、次は先頭から、前は末尾から）
+            Dim iFromComp As Integer = If(bWrap, If(aDir = 0, 0, RichTextBox1.TextLength), iFindSelectedStart)
             For Each sFind As String In arrWordMain
                 If sFind = "" Then Continue For
                 Dim iPos As Integer = -1
@@ -379,17 +381,9 @@ Partial Public Class Form1
                         If iTo > 0 Then iPos = RTBox.Find(sFind, 0, iTo, RichTextBoxFinds.Reverse)
                     End If
                 ElseIf (aOpt And 3) = 1 Then
-                    If aDir = 0 Then
-                        iPos = fFindWord_CompPicNo(sFind, If(bWrap, 0, iFindSelectedStart), 0)
-                    Else
-                        iPos = fFindWord_CompPicNo(sFind, If(bWrap, RichTextBox1.TextLength, iFindSelectedStart), 1)
-                    End If
+                    iPos = fFindWord_CompPicNo(sFind, iFromComp, aDir)
                 Else
-                    If aDir = 0 Then
-                        iPos = fFindWord_CompEng(sFindWord, If(bWrap, 0, iFindSelectedStart), 0)
-                    Else
-                        iPos = fFindWord_CompEng(sFindWord, If(bWrap, RichTextBox1.TextLength, iFindSelectedStart), 1)
-                    End If
+                    iPos = fFindWord_CompEng(sFindWord, iFromComp, aDir)
                     iLen = RichTextBox1.SelectionLength '複合語は１語目から２語目の終わりまで
                 End If
                 ' 検出は開始位置 > 0 のみ（subFindWord_First と同じ）。次は最も近い後ろ、前は最も近い手前を採る
