@@ -134,26 +134,37 @@ Public Module TestApp
         Next
     End Sub
 
+    ''' <summary>
+    ''' Hands each visible modal form (Mono shows the common dialogs as forms) to answer until it
+    ''' returns True for one it has answered.
+    ''' </summary>
+    Public Sub AnswerNextDialog(answer As Func(Of Form, Boolean))
+        Run(Sub()
+                Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
+                AddHandler t.Tick, Sub()
+                                       t.Stop()
+                                       For Each d As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                           If d.Visible AndAlso d.Modal AndAlso answer(d) Then Exit Sub
+                                       Next
+                                       t.Start()
+                                   End Sub
+                t.Start()
+            End Sub)
+    End Sub
+
     ''' <summary>Answers the next file dialog with the path (Mono's dialog: its editable combo box and OK).</summary>
     Public Sub AnswerFileDialog(path As String)
-        TestApp.Run(Sub()
-                        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
-                        AddHandler t.Tick, Sub()
-                                               For Each d As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                                   If d.Visible AndAlso d.Modal AndAlso d.AcceptButton IsNot Nothing Then
-                                                       Dim all As New List(Of Control)
-                                                       Dim walk As Action(Of Control) = Sub(c)
-                                                                                            all.Add(c)
-                                                                                            For Each k As Control In c.Controls : walk(k) : Next
-                                                                                        End Sub
-                                                       walk(d)
-                                                       t.Stop()
-                                                       all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
-                                                       d.AcceptButton.PerformClick()
-                                                   End If
-                                               Next
-                                           End Sub
-                        t.Start()
-                    End Sub)
+        AnswerNextDialog(Function(d)
+                             If d.AcceptButton Is Nothing Then Return False
+                             Dim all As New List(Of Control)
+                             Dim walk As Action(Of Control) = Sub(c)
+                                                                  all.Add(c)
+                                                                  For Each k As Control In c.Controls : walk(k) : Next
+                                                              End Sub
+                             walk(d)
+                             all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                             d.AcceptButton.PerformClick()
+                             Return True
+                         End Function)
     End Sub
 End Module

@@ -102,19 +102,12 @@ Public Class TextPaneTests
 
     ''' <summary>Answers the next colour dialog with OK (it then returns the colour it was given).</summary>
     Private Sub AnswerColorDialog()
-        TestApp.Run(Sub()
-                        Dim t As New Timer With {.Interval = 100}
-                        AddHandler t.Tick, Sub()
-                                               For Each d As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                                   Dim ok = d.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "OK")
-                                                   If d.Visible AndAlso d.Modal AndAlso ok IsNot Nothing Then
-                                                       t.Stop()
-                                                       ok.PerformClick()
-                                                   End If
-                                               Next
-                                           End Sub
-                        t.Start()
-                    End Sub)
+        TestApp.AnswerNextDialog(Function(d)
+                                     Dim ok = d.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "OK")
+                                     If ok Is Nothing Then Return False
+                                     ok.PerformClick()
+                                     Return True
+                                 End Function)
     End Sub
 
     <Fact>
