@@ -292,6 +292,7 @@ Partial Public Class Form1
 			ElseIf sText = "Tiff Viewerで見る" Then
 				subPic_TiffViewerAct()
 
+			ElseIf sText = "サムネイルの表示図面数" Then
 			ElseIf sText = "サムネイルの大きさ" Then
 			ElseIf sText = "単一図面の大きさ" Then
 			ElseIf sText = "画像品質" Then

@@ -113,6 +113,10 @@ Public Class DocumentTests
                             f.Thum_SizeL_ToolStripMenuItem.PerformClick()
                         End Sub)
             Assert.Equal(10, f.iPicThumCount)
+            ClickPicMenu(f.ToolStripMenuItem1)                         ' the parent item itself: no box
+            Assert.Empty(TestApp.Messages)
+            TestApp.Run(Sub() f.ToolStripMenuItem_ThumCount_3Row.PerformClick())   ' three rows of 121 px cells
+            Assert.Equal(CInt(Int(TestApp.Get(Function() f.SplitContainer3.Panel2.ClientSize.Width) / 121)) * 3, f.iPicThumCount)
             ClickPic(1 + 2 * 121 + 100, 60)                            ' third cell (the fourth of 101 px cells)
             Assert.Equal("[3/3] 【表１】", Caption)
 
