@@ -52,27 +52,26 @@ Public Class DialogKeyWord
         Handles ButtonBColor0.Click, ButtonBColor1.Click, ButtonBColor2.Click, ButtonBColor3.Click, _
                 ButtonBColor4.Click, ButtonBColor5.Click, ButtonBColor6.Click, ButtonBColor7.Click
         Dim aLabel As Label = fLabelColor()(CInt(sender.Tag))
-
-        bColorDialog = True
-        ColorDialog1.Color = aLabel.BackColor
-        If ColorDialog1.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
-            aLabel.BackColor = ColorDialog1.Color
-        End If
-        bColorDialog = False
+        aLabel.BackColor = fColor_Choose(aLabel.BackColor)
     End Sub
 
     Private Sub ButtonFColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles ButtonFColor0.Click, ButtonFColor1.Click, ButtonFColor2.Click, ButtonFColor3.Click, _
                 ButtonFColor4.Click, ButtonFColor5.Click, ButtonFColor6.Click, ButtonFColor7.Click
         Dim aLabel As Label = fLabelColor()(CInt(sender.Tag))
+        aLabel.ForeColor = fColor_Choose(aLabel.ForeColor)
+    End Sub
 
+    '色の設定画面で選んだ色（キャンセルなら元の色）
+    Private Function fColor_Choose(ByVal aColor As Color) As Color
         bColorDialog = True
-        ColorDialog1.Color = aLabel.ForeColor
+        ColorDialog1.Color = aColor
         If ColorDialog1.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
-            aLabel.ForeColor = ColorDialog1.Color
+            aColor = ColorDialog1.Color
         End If
         bColorDialog = False
-    End Sub
+        Return aColor
+    End Function
 
     'OK : 設定して、表示中の公報のハイライトをやり直す
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click

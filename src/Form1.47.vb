@@ -504,9 +504,6 @@ Partial Public Class Form1
     Public Sub subList_SetShosiAll(ByVal iStartRow As Integer, ByVal iCount As Integer)
         Dim iRow As Integer
 
-        If iStartRow < 0 Then iStartRow = 0
-        If iStartRow + iCount > DataGridView1.RowCount Then iCount = DataGridView1.RowCount - iStartRow
-
         For iRow = iStartRow To iStartRow + iCount - 1
             If bFcList_IsExistShosi(iRow) Then
                 bFcList_SetShosiOne(iRow)
