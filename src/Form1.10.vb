@@ -40,9 +40,8 @@ Partial Public Class Form1
         Dim iCnt3 As Integer
 
         Try
-            ' This flag is cleared only at the end of the Try body. If an exception reaches the
-            ' Catch at the bottom, both this flag and bCntr_SplitOpe are left as they were set
-            ' here.
+            ' This flag is cleared at the end of the Try body. If an exception reaches the
+            ' Catch at the bottom, both this flag and bCntr_SplitOpe are reset there.
             bIsDoing_SetTxtAndPic = True
 
             ' Kept False while this method moves the splitters, and set back to True at the end.
@@ -82,7 +81,7 @@ Partial Public Class Form1
 
                 Else
                     MsgBox("ファイルが存在しません" & vbCrLf & _
-                    "[" & sGazDirPdf & aFileName & ".pdf" & "]", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxSetForeground)
+                    "[" & sGazDirPdf & aFileName & ".pdf" & "]", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxSetForeground)
                 End If
 
             ElseIf aFileExt = "px_All" Or aFileExt = "px_Xml" Or aFileExt = "px_Pdf" Then   '拡張子がpxa又はpxb又はpxdの場合は、テキストファイルとＰＤＦのビューワーの２つにして終了する
@@ -111,8 +110,9 @@ Partial Public Class Form1
 
                         ' After a read failure the PDF check below still runs, so the PDF can be
                         ' shown without its text.
+                        If oFread IsNot Nothing Then oFread.Close()
                         strStream = ""
-                        MsgBox("ファイルの読み込みに失敗しました。再度、読み直しで可能な場合もあります。", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxSetForeground)
+                        MsgBox("ファイルの読み込みに失敗しました。再度、読み直しで可能な場合もあります。", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxSetForeground)
                         RichTextBox1.Text = ""
                         RichTextBox2.Text = ""
                         RichTextBox3.Text = ""
@@ -453,7 +453,7 @@ Partial Public Class Form1
                     '***  見つかったPDFファイルを表示 ***
 
                     SplitPos_Set("pdf/pdf")
-                    subPdf_SetDouble(aPatNo, sGazDirPdf & aFileName)
+                    subPdf_SetDouble(Path.GetFileNameWithoutExtension(aFileName), sGazDirPdf & Path.GetFileNameWithoutExtension(aFileName))
                     subTxt_Erase()
 
                     ' Overwrites the values set by subPdf_SetDouble with the file actually found,
@@ -499,6 +499,9 @@ Partial Public Class Form1
 
             ' Shows the full exception text and empties all three text boxes.
             MsgBox("エラーが発生しました:" & ex.ToString, MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxSetForeground)
+            If oFread IsNot Nothing Then oFread.Close()
+            bCntr_SplitOpe = True
+            bIsDoing_SetTxtAndPic = False
             RichTextBox1.Text = ""
             RichTextBox2.Text = ""
             RichTextBox3.Text = ""
@@ -547,17 +550,17 @@ Partial Public Class Form1
 
         If iSplitterType <> 0 Then
             ' Clamps the stored distance to the container. For example, a stored 600 with a height
-            ' of 450 becomes 450. SplitContainer1 is measured by height and SplitContainer2 by
-            ' width.
-            If SplitContainer1.Size.Height >= P_H Then
+            ' of 450 becomes 450 less the splitter width and the second panel's minimum size.
+            ' SplitContainer1 is measured by height and SplitContainer2 by width.
+            If SplitContainer1.Size.Height - SplitContainer1.SplitterWidth - SplitContainer1.Panel2MinSize >= P_H Then
                 SplitContainer1.SplitterDistance = P_H                ''SplitContainer2に当たる
             Else
-                SplitContainer1.SplitterDistance = SplitContainer1.Size.Height
+                SplitContainer1.SplitterDistance = SplitContainer1.Size.Height - SplitContainer1.SplitterWidth - SplitContainer1.Panel2MinSize
             End If
-            If SplitContainer2.Size.Width >= P_W Then               ''３つのスプリット
+            If SplitContainer2.Size.Width - SplitContainer2.SplitterWidth - SplitContainer2.Panel2MinSize >= P_W Then               ''３つのスプリット
                 SplitContainer2.SplitterDistance = P_W                ''SplitContainer3に当たる
             Else
-                SplitContainer2.SplitterDistance = SplitContainer2.Size.Width
+                SplitContainer2.SplitterDistance = SplitContainer2.Size.Width - SplitContainer2.SplitterWidth - SplitContainer2.Panel2MinSize
             End If
         End If
 
@@ -627,8 +630,7 @@ Partial Public Class Form1
 
         '処理待たせる
         If WebBrowserLeft.Visible = True Then
-            ' Focus is moved one second later by tm1_tick. The timer keeps ticking every second
-            ' until it succeeds.
+            ' Focus is moved one second later by tm1_tick. The timer ticks only once.
             tm1.Interval = 1000
             tm1.Start()
         End If
@@ -647,9 +649,9 @@ Partial Public Class Form1
 
         nowCtl = Me.ActiveControl()
 
+        tm1.Stop()
         '念のため、SplitContainer1上にフォーカスがある場合のみフォーカスを移す
         If nowCtl Is SplitContainer1 Then
-            tm1.Stop()
             Me.DataGridView1.Focus()
         End If
 

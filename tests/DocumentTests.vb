@@ -149,6 +149,7 @@ Public Class DocumentTests
                 Show(row)
                 Assert.Equal({False, True, True}, TestApp.Get(Function() {f.TabControl1Text.Visible, f.WebBrowserLeft.Visible, f.WebBrowserRight.Visible}))
             Next
+            Assert.Equal("WO2005018452A1", TestApp.Get(Function() f.sCurPicPatNo))     ' the viewers open the file found
             Assert.Empty(TestApp.Messages)
         Finally
             TestApp.Close()
