@@ -89,7 +89,7 @@ Partial Public Class Form1
                                 S = Mid(sBuf, iIndexD4 + Len("/N ") + 3, 1)
                                 If IsNumeric(S) = True Then
                                     aPages = aPages * 10 + Val(S)
-                                    S = Mid(sBuf, iIndexD4 + Len("/N ") + 3, 1)
+                                    S = Mid(sBuf, iIndexD4 + Len("/N ") + 4, 1)
                                     If IsNumeric(S) = True Then
                                         aPages = 0
                                     End If
@@ -119,8 +119,8 @@ Partial Public Class Form1
                                 S = Mid(sBuf, iIndexT2 + Len("/Count ") + 3, 1)
                                 If IsNumeric(S) = True Then
                                     aPages = aPages * 10 + Val(S)
-                                    '1000page以上の時
-                                    S = Mid(sBuf, iIndexT2 + Len("/Count ") + 3, 1)
+                                    '10000page以上の時
+                                    S = Mid(sBuf, iIndexT2 + Len("/Count ") + 4, 1)
                                     If IsNumeric(S) = True Then
                                         aPages = 0
                                     End If
@@ -641,6 +641,7 @@ Partial Public Class Form1
                         aMenu.Items.Add(sList_MenuPopItem(i))
                     Next i
                     AddHandler aMenu.ItemClicked, AddressOf subList_MenuPopup_Select
+                    AddHandler aMenu.Closed, Sub(s, ev) Me.BeginInvoke(New MethodInvoker(AddressOf aMenu.Dispose))
                     iX = 0
                     iY = 0
                     If DataGridView1.CurrentCell IsNot Nothing Then
@@ -676,8 +677,8 @@ Partial Public Class Form1
                     RichTextBox1.SelectionStart = 0
                     RichTextBox1.SelectionLength = 0
                 Case Keys.End
-                    RichTextBox1.SelectionStart = 0
-                    RichTextBox1.SelectionLength = RichTextBox1.TextLength - 1
+                    RichTextBox1.SelectionStart = RichTextBox1.TextLength
+                    RichTextBox1.SelectionLength = 0
                 Case Keys.PageUp
                     If (aKeyModify And Keys.Shift) <> Keys.Shift Then
                         ' PageUp and PageDown move the caret 50 characters, not one screen, and
@@ -695,7 +696,7 @@ Partial Public Class Form1
                         If RichTextBox1.SelectionStart + 50 < RichTextBox1.TextLength Then
                             RichTextBox1.SelectionStart = RichTextBox1.SelectionStart + 50
                         Else
-                            RichTextBox1.SelectionStart = RichTextBox1.TextLength - 1
+                            RichTextBox1.SelectionStart = RichTextBox1.TextLength
                         End If
                         RichTextBox1.SelectionLength = 0
                     End If

@@ -219,6 +219,9 @@ Public Class TextPaneTests
                 found.Add(TestApp.Get(Function() f.RichTextBox1.SelectedText))
             Next
             Assert.Equal({"請求の範囲", "詳細な説明", "発明が解決しようとする課題", "発明を実施するための形態", "発明の効果", "図面の簡単な説明", "補正書"}, found)
+            ' End puts the caret after the last character.
+            TestApp.Run(Sub() GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.RichTextBox1, {New KeyEventArgs(Keys.End)}))
+            Assert.Equal(Text1.Length & ":", Selected())
             Assert.Empty(TestApp.Messages)
         Finally
             Done()
