@@ -164,7 +164,7 @@ lblNext:
                             ' Stored check and text cells start with a two-character family mark,
                             ' so Mid from 3 drops it; "!_True" becomes "True". Anything other than
                             ' "True" clears the check.
-                            If Mid(sArgDat(intRoop2), 3) = "True" Then
+                            If sArgDat.Length > intRoop2 AndAlso Mid(sArgDat(intRoop2), 3) = "True" Then
                                 DataGridView1.Rows(intRoop1).Cells(intRoop2 + LIST_BASECOL).Value = True
                             Else
                                 DataGridView1.Rows(intRoop1).Cells(intRoop2 + LIST_BASECOL).Value = False
@@ -174,7 +174,7 @@ lblNext:
                                 Mid(sList_ColJun(intRoop2), 1, Len("要否")) = "要否" Or _
                                 Mid(sList_ColJun(intRoop2), 1, Len("択一選択")) = "択一選択" Then
 
-                            sArgEvery = Mid(sArgDat(intRoop2), 3)
+                            sArgEvery = If(sArgDat.Length > intRoop2, Mid(sArgDat(intRoop2), 3), "")
                             sArgEvery = Replace(sArgEvery, "&c", ",")
                             ' "&c" is replaced before "&a" so escaped text keeps its meaning:
                             ' "&ac" passes the first step untouched and becomes the literal "&c",
@@ -212,7 +212,7 @@ lblNext:
                                     Mid(sList_ColJun(intRoop2), 1, Len("択一選択")) = "択一選択" Then
                                 '第一優先機能：国内文書、データ変更なし
                                 '第二優先機能：コピー関連
-                                sFammiChar = Mid(sArgDat(intRoop2), 1, 2)
+                                sFammiChar = If(sArgDat.Length > intRoop2, Mid(sArgDat(intRoop2), 1, 2), "")
                                 ' The same two characters dropped above set the style: "!_"
                                 ' changed, "&_" copied from another number, "__" empty; any other
                                 ' prefix leaves the cell style alone.
@@ -349,8 +349,9 @@ lblNext:
                 Else
                     DataGridView1.CurrentCell.Value = ""
                 End If
+            Else
+                DataGridView1.CurrentCell.Value = sClicked
             End If
-            DataGridView1.CurrentCell.Value = sClicked
             ' And binds tighter than Or, so this reads (不要 and mode 2) or mode 1: mode 1 moves
             ' down after every choice, mode 2 only after 不要, any other mode never.
             If sClicked = "不要" And bList_TakuNext = 2 Or bList_TakuNext = 1 Then

@@ -40,6 +40,12 @@ Public Class ListTests
             Assert.Equal(True, Cell(f, 1, "印刷"))
             Assert.Equal(Form1.STATE20_Watch, TestApp.Get(Function() f.iMainMode1))
             Assert.Empty(TestApp.Messages)
+            ' Choosing from the 要否 menu the value the cell already holds clears it.
+            TestApp.Run(Sub()
+                            f.DataGridView1.CurrentCell = f.DataGridView1.Rows(0).Cells("要否")
+                            GetType(Form1).GetMethod("subList_MenuPopup_Select", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {Nothing, New ToolStripItemClickedEventArgs(New ToolStripMenuItem("要"))})
+                        End Sub)
+            Assert.Equal("", Cell(f, 0, "要否"))
         Finally
             TestApp.Close()
         End Try
