@@ -93,7 +93,7 @@ Partial Public Class Form1
         Dim i As Integer
         Dim bNeedChange As Boolean
 
-        If e.RowIndex > 0 Then
+        If e.RowIndex >= 0 Then
             bCntr_ChangedNormal = True
             bCntr_ChangedBackup = True
         End If
@@ -235,7 +235,7 @@ Partial Public Class Form1
         If DataGridView1.RowCount > 0 Then
             FormSort.Show()
         Else
-            MsgBox("複数キーソート：行データがありません", MsgBoxStyle.Question + MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxSetForeground)
+            MsgBox("複数キーソート：行データがありません", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxSetForeground)
         End If
 
     End Sub
