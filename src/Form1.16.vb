@@ -59,6 +59,10 @@ Partial Public Class Form1
 
 
         blOpen = False
+        If myTbl.Count = 0 Then
+            MsgBox("取り扱えないファイルです。" & vbCrLf & vbCrLf & sMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxSetForeground)
+            Exit Sub
+        End If
         ' Setting iCount to the last index ends the loop after this pass, so only the first match
         ' counts.
         For iCount = 0 To myTbl(0).Length - 1
@@ -138,7 +142,7 @@ Partial Public Class Form1
             ' Rows longer than the header are cut to header width and reported. Shorter rows leave
             ' their trailing cells empty.
             If myTbl(jrow1 + 1).Length > myTbl(0).Length Then
-                sMsg = sMsg + "データNo." & myTbl(jrow1 + 1)(0) & " (" & (jrow1 + 1).ToString & "行目" & "):配列数がヘッダより多い" & vbCrLf
+                sMsg = sMsg + "データNo." & myTbl(jrow1 + 1)(0) & " (" & (jrow1 + 2).ToString & "行目" & "):配列数がヘッダより多い" & vbCrLf
                 ReDim Preserve myTbl(jrow1 + 1)(myTbl(0).Length - 1)
             End If
 
@@ -621,8 +625,8 @@ Partial Public Class Form1
                         Exit For
                     End If
                 Next
-                sMsg = sMsg + "公報番号のない行があります。(" + (jrow1 + 2).ToString + "行目" + "～" + (jrow2 + 2).ToString + "行目)" + vbCrLf + vbCrLf + "※CSV変換前のエクセルシートの末尾に、余計な行(空白行)が混じっていないかを確認してください"
-                jrow1 = jrow2 + 1
+                sMsg = sMsg + "公報番号のない行があります。(" + (jrow1 + 2).ToString + "行目" + "～" + (jrow2 + 1).ToString + "行目)" + vbCrLf + vbCrLf + "※CSV変換前のエクセルシートの末尾に、余計な行(空白行)が混じっていないかを確認してください"
+                jrow1 = jrow2
             End If
         Next
 
