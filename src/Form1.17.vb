@@ -636,7 +636,7 @@ Partial Public Class Form1
             ' Opens the working folder through the shell, which normally means Explorer.
             System.Diagnostics.Process.Start(sGazDirPar)
         Catch ex As Exception
-            MsgBox("作業フォルダを開けません。", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxSetForeground)
+            MsgBox("作業フォルダを開けません。", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxSetForeground)
         End Try
     End Sub
 
