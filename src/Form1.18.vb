@@ -75,13 +75,10 @@ Partial Public Class Form1
         Dim bRet As Boolean = True
         Dim iCnt As Integer
 
-        ' Clearing the type lets the cache check in SetSelectPatternData tell this unfiltered load
-        ' apart from a load filtered by type.
-        sFileDbType = ""       '必ず初期化する
-
-        If sFilePattern = aFile Then
+        If sFilePattern = aFile And sFileDbType = "" Then
             '同じ物を読み込まない
         ElseIf System.IO.File.Exists(aFile) Then
+            sFilePattern = aFile
             ' Gives C_MAX_PTN + 1 slots. The loop keeps at most C_MAX_PTN rules and ignores any
             ' lines after that.
             ReDim sLine(C_MAX_PTN)
@@ -126,7 +123,7 @@ Partial Public Class Form1
 
             If bRet = False Then
                 MsgBox("パターンファイルにエラーがあります" & vbCrLf & vbCrLf & sErrAll, MsgBoxStyle.Exclamation, "中止しました")
-            ElseIf iCnt >= C_MAX_PTN - 1 Then
+            ElseIf iCnt >= C_MAX_PTN Then
                 MsgBox("パターンファイルの定義数が多すぎます" & vbCrLf & vbCrLf & sErrAll, MsgBoxStyle.Exclamation, "中止しました")
             End If
 
@@ -141,6 +138,10 @@ Partial Public Class Form1
             MsgBox("必要なファイルが見つかりません" & vbCrLf & vbCrLf & "ファイル名:" & aFile, MsgBoxStyle.Exclamation, "中止しました")
 
         End If
+
+        ' Clearing the type lets the cache check in SetSelectPatternData tell this unfiltered load
+        ' apart from a load filtered by type.
+        sFileDbType = ""       '必ず初期化する
 
         Return bRet
 
@@ -214,7 +215,7 @@ Partial Public Class Form1
 
             If bRet = False Then
                 MsgBox("パターンファイルにエラーがあります" & vbCrLf & vbCrLf & sErrAll, MsgBoxStyle.Exclamation, "中止しました")
-            ElseIf iCnt = C_MAX_PTN - 1 Then
+            ElseIf iCnt >= C_MAX_PTN Then
                 MsgBox("パターンファイルの定義数が多すぎます" & vbCrLf & vbCrLf & sErrAll, MsgBoxStyle.Exclamation, "中止しました")
             End If
 
