@@ -26,8 +26,8 @@ Partial Public Class Form1
         ' Only the data is uppercased, so lowercase data letters match uppercase pattern letters,
         ' while lowercase pattern letters stay tokens.
         str1 = UCase(str1)
-        ' iLen 0 skips the length check. An empty str1 skips the loop and goes straight to the
-        ' numeric range check.
+        ' iLen 0 skips the length check. An empty str1 skips the loop, so the pattern is checked
+        ' after it.
         If (iLen = 0 Or Len(str1) = iLen) Then
             ' i walks the data and j the pattern. Tokens longer than one character advance both
             ' cursors themselves.
@@ -108,10 +108,10 @@ Partial Public Class Form1
                                 If "0" <= Mid(str1, i + 0, 1) And Mid(str1, i + 0, 1) <= "9" And _
                                     "0" <= Mid(str1, i + 1, 1) And Mid(str1, i + 1, 1) <= "9" Then
                                     iNum = Mid(str1, i, 2)
-                                    If iNum <= 15 Then
+                                    If iNum >= 1 And iNum <= 15 Then
                                         ' A Taisho year becomes 1911 plus the year, so "05" gives
-                                        ' 1916 and "15" gives 1926. Values over 15 become 0, which
-                                        ' the check below rejects, while "00" gives 1911.
+                                        ' 1916 and "15" gives 1926. Values over 15 and "00" become 0,
+                                        ' which the check below rejects.
                                         iNum = iNum + 1911
                                     Else
                                         iNum = 0
@@ -147,7 +147,7 @@ Partial Public Class Form1
                                 If "0" <= Mid(str1, i + 0, 1) And Mid(str1, i + 0, 1) <= "9" And _
                                     "0" <= Mid(str1, i + 1, 1) And Mid(str1, i + 1, 1) <= "9" Then
                                     iNum = Mid(str1, i, 2)
-                                    If iNum <= 64 Then
+                                    If iNum >= 1 And iNum <= 64 Then
                                         ' A Showa year becomes 1925 plus the year, so "01" gives
                                         ' 1926 and "64" gives 1989.
                                         iNum = iNum + 1925
@@ -183,7 +183,7 @@ Partial Public Class Form1
                                 If "0" <= Mid(str1, i + 0, 1) And Mid(str1, i + 0, 1) <= "9" And _
                                     "0" <= Mid(str1, i + 1, 1) And Mid(str1, i + 1, 1) <= "9" Then
                                     iNum = Mid(str1, i, 2)
-                                    If iNum <= 30 Then
+                                    If iNum >= 1 And iNum <= 30 Then
                                         ' A Heisei year becomes 1988 plus the year, so "30" gives
                                         ' 2018.
                                         iNum = iNum + 1988
@@ -198,9 +198,9 @@ Partial Public Class Form1
                                     bRet = False
                                 End If
                             ElseIf "0" <= Mid(str1, i + 0, 1) And Mid(str1, i + 0, 1) <= "9" Then
-                                ' A single h reads one digit, so "7" gives 1995 and "0" gives
-                                ' 1988, which passes the zero test.
-                                iNum = Mid(str1, i, 1) + 1988
+                                ' A single h reads one digit, so "7" gives 1995, and "0" gives
+                                ' 0, which the zero test rejects.
+                                iNum = If(Mid(str1, i, 1) = "0", 0, Mid(str1, i, 1) + 1988)
                             Else
                                 DebugMsg("相違点2A:" & i & "文字目 " & str2, 1)
                                 i = Len(str1)
@@ -299,6 +299,10 @@ Partial Public Class Form1
                 End If
                 j = j + 1
             Next i
+            If Len(str1) = 0 And Len(str2) > 0 And str2 <> "*" Then
+                DebugMsg("相違点6:文字数不一致", 1)
+                bRet = False
+            End If
             ' The numeric range applies only when no year token left a value in iNum. A pattern
             ' without n leaves iNLen at 0, so it passes only if iMin <= 0 <= iMax.
             If bRet = True And iNum = 0 Then
