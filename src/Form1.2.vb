@@ -480,7 +480,7 @@ Partial Public Class Form1
         Dim cSkip() As String = New String() {"チェック", "メモ", "コード", "要否"}
         Dim bSkip As Boolean
         Dim sLineData As String
-        Dim sw As System.IO.StreamWriter
+        Dim sw As System.IO.StreamWriter = Nothing
         Dim sWk As String
         Dim sOutput As String
         Dim sValue As String
@@ -602,6 +602,12 @@ Partial Public Class Form1
 
 
             Catch ex As Exception
+                If sw IsNot Nothing Then
+                    Try
+                        sw.Dispose()
+                    Catch
+                    End Try
+                End If
                 MsgBox("予想外のエラーが発生しました [subCntr_WriteListFile]" & vbCrLf & ex.ToString, MsgBoxStyle.OkOnly Or MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical)
             End Try
 
