@@ -189,7 +189,6 @@ Partial Public Class Form1
 
             ElseIf c_ot = "*" Then    '任意個の文字
                 ConvertPattern = ConvertPattern & sKou_ge
-                i = i + 1
             Else
                 ' Characters that are not tokens are copied as they are.
                 ConvertPattern = ConvertPattern & Mid(str3, n, 1)
@@ -444,8 +443,11 @@ Partial Public Class Form1
             Dim sr As StreamReader
             ' The whole file is read as Shift_JIS.
             sr = New StreamReader(aDirIn & aTpFileXml, System.Text.Encoding.GetEncoding("Shift_JIS"))
-            sTmp = sr.ReadToEnd()
-            sr.Close()
+            Try
+                sTmp = sr.ReadToEnd()
+            Finally
+                sr.Close()
+            End Try
 
             gazStDat = New StPatDat(0)
             gazStDat.FileInfo.GxmlType = "JP_OLD"
