@@ -34,8 +34,11 @@ Partial Public Class Form1
                                 )
             ' The whole file is read into memory at once. A very large gazette reaches the
             ' OutOfMemoryException branch.
-            strWk = srReadFile.ReadToEnd()
-            srReadFile.Close()
+            Try
+                strWk = srReadFile.ReadToEnd()
+            Finally
+                srReadFile.Close()
+            End Try
 
             '--------------------------------------------------------------------
             ' SGML全体をXML加工
@@ -255,13 +258,13 @@ Partial Public Class Form1
                                             )
 
         Dim i1 As Integer
-        Dim srWrite As System.IO.StreamWriter
+        Dim srWrite As System.IO.StreamWriter = Nothing
 
         Try
             If System.IO.File.Exists(aOutFile) Then System.IO.File.Delete(aOutFile)
             srWrite = New System.IO.StreamWriter(aOutFile, False, System.Text.Encoding.GetEncoding("UTF-8"))
 
-            srWrite.WriteLine("<?xml version=""1.0"" encoding=""EUC-JP""?>")
+            srWrite.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
             srWrite.WriteLine("<?xml-stylesheet type=""text/xsl"" ?>")
             srWrite.WriteLine("<JalnoRel-gazette version=""1.0"">")
             srWrite.WriteLine("  <ファイル情報>")
@@ -391,6 +394,8 @@ Partial Public Class Form1
             MsgBox("メモリ不足になりました。", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxSetForeground)
         Catch outExc As Exception
             MsgBox("エラーが発生しました。ファイル使用中[" & aOutFile & "]と思われます。" & vbCrLf & outExc.ToString)
+        Finally
+            If srWrite IsNot Nothing Then srWrite.Close()
         End Try
 
     End Sub
@@ -426,10 +431,10 @@ Partial Public Class Form1
             ' 通知
             '----------------------------------------------------
             If System.IO.File.Exists(aFileName) Then System.IO.File.Delete(aFileName)
-            Dim sw As New System.IO.StreamWriter(aFileName, False, _
+            Using sw As New System.IO.StreamWriter(aFileName, False, _
                                     System.Text.Encoding.GetEncoding("UTF-8"))
-            sw.Write(aData)
-            sw.Close()
+                sw.Write(aData)
+            End Using
         Catch outOfMemMgr As System.OutOfMemoryException
             MsgBox("メモリ不足になりました。", _
                    MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxSetForeground)
