@@ -56,12 +56,17 @@ Partial Public Class Form1
                     If Not System.IO.File.Exists(cmds(i2)) Then
                         '引数はフォルダ名だった時
 
-                        Dim StrArrTemp As String() = GetFilesMostDeep(cmds(i2), "*.pdf")
+                        Dim StrArrTemp As String() = New String() {}
+                        Try
+                            StrArrTemp = GetFilesMostDeep(cmds(i2), "*.pdf")
+                        Catch ex As Exception
+                            MsgBox("フォルダを読み込めません" & vbCrLf & ex.Message, vbOKOnly + vbCritical + vbMsgBoxSetForeground)
+                        End Try
 
                         For Each StrFile1 As String In StrArrTemp
                             If StrFile1 <> String.Empty Then
-                                strTempB = strTempB & Path.GetFileName(StrFile1) & ","
-                                strTempA = strTempA & StrFile1 & ","
+                                strTempB = strTempB & Path.GetFileName(StrFile1) & "|"
+                                strTempA = strTempA & StrFile1 & "|"
                             End If
                         Next
 
@@ -71,8 +76,8 @@ Partial Public Class Form1
 
                             If cmds(i2) <> String.Empty Then
 
-                                strTempB = strTempB & Path.GetFileName(cmds(i2)) & ","
-                                strTempA = strTempA & cmds(i2) & ","
+                                strTempB = strTempB & Path.GetFileName(cmds(i2)) & "|"
+                                strTempA = strTempA & cmds(i2) & "|"
 
                             End If
 
@@ -90,10 +95,10 @@ Partial Public Class Form1
 
                     Dim strListAdd As String = ""
                     Dim strErr As String = ""
-                    Dim strArr6 As String() = Split(strTempA, ",")
-                    Dim strArr5 As String() = Split(strTempB, ",")
+                    Dim strArr6 As String() = Split(strTempA, "|")
+                    Dim strArr5 As String() = Split(strTempB, "|")
 
-                    ' Both strings always end with a comma, so Split leaves one empty last
+                    ' Both strings always end with a separator, so Split leaves one empty last
                     ' element. Both arrays drop it, keeping strArr6 (full paths) and strArr5
                     ' (names) index-aligned.
                     If strArr5(strArr5.Count - 1) = "" Then
@@ -166,7 +171,7 @@ Partial Public Class Form1
                             Try
                                 '書き込むファイル
                                 'StreamWriterの作成（Shift-JISで書き込む）
-                                Dim sw As New StreamWriter(sOutFile, False, System.Text.Encoding.GetEncoding("Shift_JIS"))
+                                Using sw As New StreamWriter(sOutFile, False, System.Text.Encoding.GetEncoding("Shift_JIS"))
 
                                 '書き込む
                                 sw.Write("No,ファイル名,公報番号,グループ番号,タイトル,,,,," & vbCrLf)
@@ -174,6 +179,7 @@ Partial Public Class Form1
 
                                 '閉じる
                                 sw.Close()
+                                End Using
                             Catch ex As Exception
                                 MsgBox("予想外のエラーが発生しました" & vbCrLf & ex.ToString, vbOKOnly + vbCritical + vbMsgBoxSetForeground)
 
