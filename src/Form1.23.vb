@@ -255,6 +255,8 @@ Partial Public Class Form1
                     BunkenBango = Replace(BunkenBango, "AB", "")
                     BunkenBango = Replace(BunkenBango, "B1", "")
                     BunkenBango = Replace(BunkenBango, "B2", "")
+                    BunkenBango = Replace(BunkenBango, "B3", "")
+                    BunkenBango = Replace(BunkenBango, "B5", "")
                     BunkenBango = Replace(BunkenBango, "C1", "")
                     BunkenBango = Replace(BunkenBango, "A", "")
                     BunkenBango = Replace(BunkenBango, "B", "")
@@ -286,7 +288,7 @@ Partial Public Class Form1
             Next
 
             If sMsg <> "" Then
-                MsgBox("J-PlatPatで表示できない特許番号です" & vbCrLf & sMsg, vbCritical + vbQuestion + vbMsgBoxSetForeground)
+                MsgBox("J-PlatPatで表示できない特許番号です" & vbCrLf & sMsg, vbCritical + vbMsgBoxSetForeground)
             End If
         Catch
             ' Any failure while driving the page, such as an element not found, ends here with a
