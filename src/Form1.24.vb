@@ -15,7 +15,7 @@ Partial Public Class Form1
 
         If e.Button = Windows.Forms.MouseButtons.Left Then
             '左クリック
-        ElseIf e.Button = Windows.Forms.MouseButtons.Right Then
+        ElseIf e.Button = Windows.Forms.MouseButtons.Right AndAlso e.ColumnIndex >= 0 Then
             '右クリック
             If DataGridView1.Columns(e.ColumnIndex).Name = "発明の名称" Or DataGridView1.Columns(e.ColumnIndex).Name = "出願番号" Then
                 ToolStripMenuItem_Copy.Visible = True
