@@ -106,7 +106,7 @@ Partial Public Class Form1
                     'フィルタ項目：検索語1　 名前は"Text1"
                     MSB_XML.Append("   <Text1>")
                     For iCnt2 = 0 To oFilter(iCnt).sWord1.Count - 1
-                        MSB_XML.Append("<keyword>" + oFilter(iCnt).sWord1(iCnt2) + "</keyword>")
+                        MSB_XML.Append("<keyword>" + fXml_TextToXml(oFilter(iCnt).sWord1(iCnt2)) + "</keyword>")
                     Next
                     MSB_XML.Append("</Text1>" + ControlChars.CrLf)
                     're．フィルタ項目：検索語1条件　名前は"Limit1"
@@ -121,14 +121,14 @@ Partial Public Class Form1
                     're．フィルタ項目：除外語1　 名前は"Except1"
                     MSB_XML.Append("   <Except1>")
                     For iCnt2 = 0 To oFilter(iCnt).sExcept1.Count - 1
-                        MSB_XML.Append("<keyword>" + oFilter(iCnt).sExcept1(iCnt2) + "</keyword>")
+                        MSB_XML.Append("<keyword>" + fXml_TextToXml(oFilter(iCnt).sExcept1(iCnt2)) + "</keyword>")
                     Next
                     MSB_XML.Append("</Except1>" + ControlChars.CrLf)
 
                     're．フィルタ項目：検索語2　 名前は"Text2"
                     MSB_XML.Append("   <Text2>")
                     For iCnt2 = 0 To oFilter(iCnt).sWord2.Count - 1
-                        MSB_XML.Append("<keyword>" + oFilter(iCnt).sWord2(iCnt2) + "</keyword>")
+                        MSB_XML.Append("<keyword>" + fXml_TextToXml(oFilter(iCnt).sWord2(iCnt2)) + "</keyword>")
                     Next
                     MSB_XML.Append("</Text2>" + ControlChars.CrLf)
                     're．フィルタ項目：検索語条件　名前は"Limit2"
@@ -141,7 +141,7 @@ Partial Public Class Form1
                     're．フィルタ項目：除外語2　 名前は"Except2"
                     MSB_XML.Append("   <Except2>")
                     For iCnt2 = 0 To oFilter(iCnt).sExcept2.Count - 1
-                        MSB_XML.Append("<keyword>" + oFilter(iCnt).sExcept2(iCnt2) + "</keyword>")
+                        MSB_XML.Append("<keyword>" + fXml_TextToXml(oFilter(iCnt).sExcept2(iCnt2)) + "</keyword>")
                     Next
                     MSB_XML.Append("</Except2>" + ControlChars.CrLf)
 

@@ -112,6 +112,13 @@ Public Class EditFilterTests
             Assert.Equal("0001,0003", Shown(f))
             Assert.Equal({"ナノ"}, TestApp.Get(Function() f.oFilter(0).sWord1))
             Assert.Empty(TestApp.Messages)
+            ' A keyword with & is saved and read back as typed.
+            TestApp.Run(Sub() f.フィルタ全解除ToolStripMenuItem.PerformClick())
+            TextFilter(f, "A&B")
+            TestApp.Run(Sub() f.sub_SaveXmlFilter(sFile))
+            TestApp.Run(Sub() f.Filter_Exect(sFile))
+            Assert.Equal({"A&B"}, TestApp.Get(Function() f.oFilter(0).sWord1))
+            Assert.Empty(TestApp.Messages)
         Finally
             TestApp.Close()
         End Try
