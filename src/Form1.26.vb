@@ -775,6 +775,10 @@ Partial Public Class Form1
 
         End If
 
+        imgFilterNor.Dispose()
+        imgFilterUp.Dispose()
+        imgFilterDw.Dispose()
+
     End Sub
     '----------------------------------------------------------
     Private Sub DataGridView1_CurrentCell_DataGridView1(ByVal iArgX As Integer, ByVal iArgY As Integer)
