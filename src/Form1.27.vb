@@ -624,7 +624,7 @@ Partial Public Class Form1
         For i = 0 To aList.Count - 1
             If bDup1(i) = False Then
 
-                iOuts = aOuts.Count + 1
+                iOuts = aOuts.Count
                 ReDim Preserve aOuts(iOuts)
                 aOuts(iOuts) = aList(i)
             End If
