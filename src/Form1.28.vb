@@ -43,7 +43,7 @@ Partial Public Class Form1
 
         For i As Integer = 0 To sItemList.Count - 1
             If bHit(i) = False Then
-                Dim iAddIdx As Integer = sMisItemList.Count + 1
+                Dim iAddIdx As Integer = sMisItemList.Count
                 ReDim Preserve sMisItemList(iAddIdx)
                 sMisItemList(iAddIdx) = sItemList(i)
             End If
