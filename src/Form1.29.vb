@@ -48,12 +48,12 @@ Partial Public Class Form1
         If aReDraw = True Or aReMake = True And iPicThumCount <> 0 And iPicCount = 100 And iPicCount <> iPicOrgCount Then
 
             iPicWideNum = iTxtPic_PicChosen - 1  '番号⇒インデックス
-            If iPicWideNum <= 0 Then iPicWideNum = 1
+            If iPicWideNum < 0 Then iPicWideNum = 0
 
             Dim framect As Integer = 0
 
             Try
-                Dim fs As System.IO.FileStream = System.IO.File.OpenRead(aFileName)
+                Using fs As System.IO.FileStream = System.IO.File.OpenRead(aFileName)
                 Dim img As System.Drawing.Image
                 img = System.Drawing.Image.FromStream(fs, False, False)
                 Dim dim1 As New System.Drawing.Imaging.FrameDimension(img.FrameDimensionsList(0))
@@ -63,6 +63,7 @@ Partial Public Class Form1
                 ' If the chosen number is past the last frame, start on the first page.
                 If framect <= iPicWideNum Then iPicWideNum = 0
                 img.Dispose()
+                End Using
             Catch ex As Exception
                 framect = 0
                 iPicCount = 0
@@ -167,10 +168,11 @@ Partial Public Class Form1
             Dim g As Graphics
             Dim im As Image
             Dim dim1 As FrameDimension
+            Dim fs As System.IO.FileStream = Nothing
             Try
                 ' Image.FromStream needs the stream open for as long as im is used, since frames
                 ' are read from it on SelectActiveFrame.
-                Dim fs As System.IO.FileStream = System.IO.File.OpenRead(aFileName)
+                fs = System.IO.File.OpenRead(aFileName)
                 im = System.Drawing.Image.FromStream(fs, False, False)
             Catch ex As Exception
                 im = My.Resources.表示不可
@@ -286,6 +288,7 @@ Partial Public Class Form1
             '------------------------------------------------------------
             g.Dispose()
             im.Dispose()
+            If fs IsNot Nothing Then fs.Close()
         ElseIf iModePicWideThum = 1 Then 'サムネイルの時
 
             MenuP_SaveJpg_ToolStripMenuItem.Enabled = False
@@ -326,9 +329,10 @@ Partial Public Class Form1
                 Dim g As Graphics
                 Dim im As Image
                 Dim dim1 As FrameDimension
+                Dim fs As System.IO.FileStream = Nothing
 
                 Try
-                    Dim fs As System.IO.FileStream = System.IO.File.OpenRead(aFileName)
+                    fs = System.IO.File.OpenRead(aFileName)
                     im = System.Drawing.Image.FromStream(fs, False, False)
                 Catch ex As Exception
                     im = My.Resources.表示不可
@@ -347,6 +351,8 @@ Partial Public Class Form1
                 iPicRowCount = Int(i_Left / (iBaseSizeW * iPicRate + 1))
                 If iPicRowCount = 0 Then
                     MsgBox("幅が小さくて、図面が表示できません", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground)
+                    im.Dispose()
+                    If fs IsNot Nothing Then fs.Close()
                     Exit Sub
                 End If
                 ' Rows are rounded up: 20 thumbnails in 6 columns give 3 rows remainder 2, so 4
@@ -370,8 +376,13 @@ Partial Public Class Form1
                 '本体-----------------------------------------------------------------
                 g = fPic_AutoGraphics(PictureBox1)
                 Dim btemp As Boolean = False
+                Dim imTiff As Image = im
                 For i As Integer = iPicThumStart To iPicThumLast
                     Dim temp2 As Integer = f_NumToPicId(i, iPicId, True)
+                    If Not im Is imTiff Then
+                        im.Dispose()
+                        im = imTiff
+                    End If
                     Try
                         im.SelectActiveFrame(dim1, temp2)
                     Catch ex As OutOfMemoryException
@@ -492,7 +503,9 @@ Partial Public Class Form1
                 g.DrawRectangle(Aquared, myImageRectR)
                 Aquared.Dispose()
                 g.Dispose()
+                If Not im Is imTiff Then imTiff.Dispose()
                 im.Dispose()
+                If fs IsNot Nothing Then fs.Close()
 
             Else
                 ''イメージがスクロールした後の再描画で使用、イメージのグラフィックスを取得する

@@ -43,16 +43,16 @@ Public Class DocumentTests
             ' The bibliographic pane's text as the converters give it (before the RTF step).
             Dim biblio As String = Nothing
             TestApp.Run(Sub() AddHandler f.RichTextBox2.TextChanged, Sub() If f.RichTextBox2.Text.StartsWith(Form1.TEXT_START) Then biblio = f.RichTextBox2.Text)
-            ' Row 0 (SGML) is shown at start: claims, and the drawing the code starts on with its caption.
+            ' Row 0 (SGML) is shown at start: claims, and its first drawing with its caption.
             Assert.Equal(2, f.iTxtPat_ClaimCount)
             Assert.Equal("請求項１に記載の試験装置。", f.sTxtPat_Claim(1).Trim())
-            Assert.Equal("[2/3] 【図２】 装置の側面図である。", Caption)
+            Assert.Equal("[1/3] 【図１】 装置の正面図である。", Caption)
 
             TestApp.Run(Sub() f.ButtonGoDown.PerformClick())           ' 次
             TestApp.Pump(200)
             Assert.Equal(1, f.iListCurrent)
             Assert.Equal("測定を行う測定装置。", f.sTxtPat_Claim(0).Trim())
-            Assert.Equal("[2/2] 【図２】 測定装置の上面図。", Caption)
+            Assert.Equal("[1/2] 【図１】 測定装置の正面図。", Caption)
             Assert.Contains("【公報番号】特開2007-000123 （2007/01/04）", biblio)
             Assert.Contains("【出願番号】特願2005-190001　（2005/06/29）", biblio)
 
@@ -78,6 +78,8 @@ Public Class DocumentTests
             Dim jpg = Path.Combine(Path.GetTempPath(), "docs-test-fig.jpg")
             If File.Exists(jpg) Then File.Delete(jpg)
             TestApp.Run(Sub() f.ButtonPicGoRight.PerformClick())       ' →
+            Assert.Equal("[2/3] 【図２】 装置の側面図である。", Caption)
+            TestApp.Run(Sub() f.ButtonPicGoRight.PerformClick())
             Assert.Equal("[3/3] 【表１】", Caption)
             TestApp.Run(Sub()
                             f.ButtonPicGoLeft.PerformClick()           ' ←
