@@ -98,6 +98,7 @@ Partial Public Class Form1
             sRec = Mid(sRec, 1, Len(sRec) - 1)
             ' The header stays in sRec with its line break and goes out in the same WriteLine as
             ' the first row. sRec is cleared after every write, so only that first row carries it.
+            ' With no rows it is written on its own.
             sRec = sRec & vbCrLf
             If DataGridView1.RowCount > 0 Then 'Datagridにデータあった場合
                 For ix = 0 To DataGridView1.RowCount - 1
@@ -137,10 +138,18 @@ Partial Public Class Form1
                     sw.WriteLine(sRec)
                     sRec = ""
                 Next ix
+            Else
+                sw.Write(sRec)
             End If
             sw.Close()
             sw.Dispose()
         Catch ex As Exception
+            If sw IsNot Nothing Then
+                Try
+                    sw.Dispose()
+                Catch
+                End Try
+            End If
             ' Any failure while opening or writing ends up here. The message points to the file
             ' being open in another program.
             MsgBox("ファイル保存失敗しました" & vbCrLf _
@@ -284,11 +293,11 @@ Partial Public Class Form1
                 If sender IsNot Nothing Then sRecursionLimit = 1 Else sRecursionLimit += 1
 
                 If sRecursionLimit < 3 Then
-                    MsgBox("ファイル名を指定して下さい", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxSetForeground _
+                    MsgBox("ファイル名を指定して下さい", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxSetForeground _
                            )
                     FSave_ToolStripMenuItem_Click(Nothing, e)
                 Else
-                    MsgBox("システム保護のため、中止します", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxSetForeground)
+                    MsgBox("システム保護のため、中止します", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxSetForeground)
 
                 End If
 
@@ -354,7 +363,7 @@ Partial Public Class Form1
                 '2017/04 「Lst」フォルダ確認 後ろから検索
                 If Len(delBuf) <> InStrRev(delBuf.ToLower(), "lst\") - 1 + Len("Lst\") Then
                     MsgBox("「Lst」フォルダ内のリストファイルのみ利用できます。",
-                           MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxSetForeground)
+                           MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxSetForeground)
                     ' Every exit from this handler must set STATE20_Watch again, or iMainMode1
                     ' stays at the load value 10.
                     iMainMode1 = STATE20_Watch 'v40ab
