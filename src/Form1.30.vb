@@ -112,7 +112,7 @@ Partial Public Class Form1
 				ElseIf aPicNo = iPicWideNum Then
 				ElseIf aPicNo < 0 And iPicThumCount = 0 Or aPicNo < iPicThumStart And iPicThumCount > 0 Then
 				Else
-					If iPicCount >= aPicNo AndAlso (iPicThumCount = 0 Or iPicThumCount > 0 And iPicThumCount + iPicThumStart > aPicNo) Then
+					If iPicCount > aPicNo AndAlso (iPicThumCount = 0 Or iPicThumCount > 0 And iPicThumCount + iPicThumStart > aPicNo) Then
 						subPic_DrawRect(aPicNo)
 					End If
 				End If
@@ -502,26 +502,32 @@ Partial Public Class Form1
 						sFindWord = "【代表図】"
 					End If
 				End If
-				' Unlike the enlarged branch, these loops run even when a name was found, so a
-				' later table's match replaces an earlier one.
-				For i = 0 To iTxtPic_ChartCount - 1
-					If iTxtPic_ChartNo(i) = iCurNo + 1 Then
-						sFindWord = sTxtPic_ChartName(i)
-						i = iTxtPic_ChartCount - 1
-					End If
-				Next
-				For i = 0 To iTxtPic_ChemiCount - 1
-					If iTxtPic_ChemiNo(i) = iCurNo + 1 Then
-						sFindWord = sTxtPic_ChemiName(i)
-						i = iTxtPic_ChemiCount - 1
-					End If
-				Next
-				For i = 0 To iTxtPic_MathCount - 1
-					If iTxtPic_MathNo(i) = iCurNo + 1 Then
-						sFindWord = sTxtPic_MathName(i)
-						i = iTxtPic_MathCount - 1
-					End If
-				Next
+				' As in the enlarged branch, these loops run only while no name was found, so the
+				' first match wins.
+				If sFindWord = "" Then
+					For i = 0 To iTxtPic_ChartCount - 1
+						If iTxtPic_ChartNo(i) = iCurNo + 1 And sTxtPic_ChartName(i) <> "" Then
+							sFindWord = sTxtPic_ChartName(i)
+							i = iTxtPic_ChartCount - 1
+						End If
+					Next
+				End If
+				If sFindWord = "" Then
+					For i = 0 To iTxtPic_ChemiCount - 1
+						If iTxtPic_ChemiNo(i) = iCurNo + 1 Then
+							sFindWord = sTxtPic_ChemiName(i)
+							i = iTxtPic_ChemiCount - 1
+						End If
+					Next
+				End If
+				If sFindWord = "" Then
+					For i = 0 To iTxtPic_MathCount - 1
+						If iTxtPic_MathNo(i) = iCurNo + 1 Then
+							sFindWord = sTxtPic_MathName(i)
+							i = iTxtPic_MathCount - 1
+						End If
+					Next
+				End If
 				If sFindWord <> "" Then
 					sFindWord = fc_GetInnerString(sFindWord, "【", "】")
 					sFindWord = Replace(sFindWord, "　", "")
