@@ -86,6 +86,7 @@ Partial Public Class Form1
             End Try
         End If
         pagbmpOld.Dispose()
+        fsImgOld.Close()
     End Sub
 
     ''' <summary>
@@ -389,8 +390,8 @@ Label0:
         Next
 
         ' "画" followed by a number is taken directly as the 1-based page. A non-numeric remainder
-        ' makes CInt throw.
-        If Mid(aName, 1, 1) = "画" Then iPageCalled = CInt(Mid(aName, 2))
+        ' is skipped.
+        If Mid(aName, 1, 1) = "画" AndAlso IsNumeric(Mid(aName, 2)) Then iPageCalled = CInt(Mid(aName, 2))
 
         ' Page numbers are 1-based, so 0 means not found. A found page switches to full view of
         ' that drawing.
@@ -399,7 +400,7 @@ Label0:
             iModePicWideThum = 0
             subPic_SetPic(sCurPicFile, sCurPicSort, False, False)
         Else
-            MsgBox("該当する図面がありません" & vbCrLf & "[" & aName & "]", MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Question Or MsgBoxStyle.Critical)
+            MsgBox("該当する図面がありません" & vbCrLf & "[" & aName & "]", MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical)
         End If
     End Sub
 
@@ -422,11 +423,15 @@ Label0:
             fs.Close()
         Catch ex As System.OutOfMemoryException
             MsgBox("メモリが不足しています。再起動してください。", MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical)
+            iFileSize = 0
+            ReDim byBufr(0)
             GC.Collect()
         Catch ex As System.Exception
             MsgBox(ex.ToString, MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical)
             iFileSize = 0
             ReDim byBufr(0)
+        Finally
+            If fs IsNot Nothing Then fs.Close()
         End Try
     End Sub
 
@@ -440,7 +445,7 @@ Label0:
         If iFileSize <> 0 Then
             iMax = -1
             If byBufr.Length <= 8 Then
-                MsgBox("メモリが異常です。TifGetFrameCount", MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical Or MsgBoxStyle.Question)
+                MsgBox("メモリが異常です。TifGetFrameCount", MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical)
                 TifGetFrameCount = 0
             Else
                 iOffset = 8 : iCount = 0
@@ -456,7 +461,7 @@ Label0:
                     iCount += 1
                 Loop Until iCount > 2999
                 ' With no zero link in 3000 directories, the result falls back to C_MAX_PTN+1.
-                If iMax = -1 Then MsgBox("図面数が3000以上と算出しました。想定外のために中断しました。", MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical Or MsgBoxStyle.Question) : iMax = C_MAX_PTN
+                If iMax = -1 Then MsgBox("図面数が3000以上と算出しました。想定外のために中断しました。", MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical) : iMax = C_MAX_PTN
                 TifGetFrameCount = iMax + 1
             End If
         Else
@@ -501,11 +506,11 @@ Label0:
                 TifSelectInfoComp = iOffset3
             End If
         ElseIf aPageCalled < 0 Then
-            MsgBox("印刷エラーです(印刷不可の図面、または、図面番号間違い、など)", MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical Or MsgBoxStyle.Question)
+            MsgBox("印刷エラーです(印刷不可の図面、または、図面番号間違い、など)", MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical)
         ElseIf aPageCalled >= 10000 Then
-            MsgBox("1000ページ制限超過(保護のため、1000ページ以上の印刷はできません)", MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical Or MsgBoxStyle.Question)
+            MsgBox("1000ページ制限超過(保護のため、1000ページ以上の印刷はできません)", MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical)
         Else
-            MsgBox("エラーが発生しました", MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical Or MsgBoxStyle.Question)
+            MsgBox("エラーが発生しました", MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical)
         End If
     End Function
 
@@ -560,7 +565,7 @@ Label0:
                 TifSelectInfoId = CInt(sRes) + 10000
             End If
         Else
-            MsgBox("内部エラー 01(図面番号間違い)", MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical Or MsgBoxStyle.Question)
+            MsgBox("内部エラー 01(図面番号間違い)", MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.Critical)
             TifSelectInfoId = 0
         End If
 

@@ -259,6 +259,15 @@ Public Class TextPaneTests
                         End Sub)
             Assert.StartsWith("[1/2] 【図１】", TestApp.Get(Function() f.LabelPicName.Text))
             Assert.Empty(TestApp.Messages)
+            ' "画" with no page number after it names no drawing.
+            TestApp.Run(Sub()
+                            f.RichTextBox1.Select(at, 0)
+                            f.RichTextBox1.SelectedText = "画面"
+                            f.RichTextBox1.Select(at, 2)
+                            f.MenuT_DispPic_ToolStripMenuItem.PerformClick()
+                        End Sub)
+            TestApp.Pump(300)
+            Assert.Contains(TestApp.Messages, Function(m) m.Contains("該当する図面がありません"))
         Finally
             Done()
         End Try
