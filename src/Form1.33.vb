@@ -347,7 +347,7 @@ Partial Public Class Form1
                 Else
                     wText = fc_GetElement(aSet1, "(11)【公告番号】")
                     If wText = "" Then
-                        MsgBox("公報種別が不明です", vbQuestion + vbCritical + vbMsgBoxSetForeground)
+                        MsgBox("公報種別が不明です", vbCritical + vbMsgBoxSetForeground)
                     End If
                     wText = fc_GetOuterString(wText, "（", "）")
                     wText = StrConv(wText, VbStrConv.Narrow)
@@ -461,7 +461,7 @@ Partial Public Class Form1
                 Else
                     wText = fc_GetElement(aSet1, "(11)【公告番号】")
                     If wText = "" Then
-                        MsgBox("想定外のエラーです(実用新案公告でも特許公報でもない)", vbQuestion + vbCritical + vbMsgBoxSetForeground)
+                        MsgBox("想定外のエラーです(実用新案公告でも特許公報でもない)", vbCritical + vbMsgBoxSetForeground)
                     End If
                     wText = fc_GetOuterString(wText, "（", "）")
                     wText = StrConv(wText, VbStrConv.Narrow)
@@ -493,7 +493,7 @@ Partial Public Class Form1
                     wText = StrConv(wText, VbStrConv.Narrow)
                     astartpos = InStr(wText, vbLf) 'トラップ付
                     If astartpos <> 0 Then
-                        wText = Mid(wText, 1, astartpos)
+                        wText = Mid(wText, 1, astartpos - 1)
                     End If
                     wText = fc_ConvDate(wText)
                     gid = gid & "　（" & wText & "）" & vbCrLf
@@ -518,7 +518,7 @@ Partial Public Class Form1
                 subErrMsg_SetText("異常データがあります:公報種別が規定外です" & vbCrLf)
             End If
             '考案、発明
-            If txt_state = 10 Or txt_state = LIST_COL_SHUDAY Then
+            If txt_state = 10 Or txt_state = LIST_COL_SHUDAY Or txt_state = LIST_COL_SHUNO Then
                 sShuryo = "(54)【考案の名称】"
             Else
                 sShuryo = "(54)【発明の名称】"
@@ -987,7 +987,7 @@ Partial Public Class Form1
 
             ' Errors collected since subErrMsg_Clear are shown once, at the end.
             If fcErrMsg_ContainsText() Then
-                MsgBox(fcErrMsg_GetText(), vbCritical + vbQuestion + vbMsgBoxSetForeground)
+                MsgBox(fcErrMsg_GetText(), vbCritical + vbMsgBoxSetForeground)
             End If
         Catch ex As Exception
             ' Any exception, such as a failed CInt or an out-of-range Substring, clears the views.
