@@ -55,9 +55,9 @@ Partial Public Class Form1
         ' This must run before the next line, because the pattern vbLf & " " is a prefix of this
         ' one.
         sDoc04 = Replace(sDoc04, vbLf & "  図", "@@改行   図")
-        ' The space moves in front of the mark here, and the last replacement of the second pass
-        ' puts it back after the line feed.
-        sDoc04 = Replace(sDoc04, vbLf & " ", " @@改行 ")
+        ' A separate mark is used here, and the last replacement of the second pass turns it back
+        ' into the line feed and the space.
+        sDoc04 = Replace(sDoc04, vbLf & " ", "@@改行_ ")
 
         ' Every line feed not marked above is removed, so the first pass must cover every break
         ' that should survive.
@@ -75,7 +75,7 @@ Partial Public Class Form1
         sDoc04 = Replace(sDoc04, "）@@改行 ", "）" & vbLf)
         sDoc04 = Replace(sDoc04, "@@改行 （", vbLf & "（")
         sDoc04 = Replace(sDoc04, "@@改行   図", vbLf & "  図")
-        sDoc04 = Replace(sDoc04, " @@改行 ", vbLf & " ")
+        sDoc04 = Replace(sDoc04, "@@改行_ ", vbLf & " ")
 
         F_txtVBLF = sDoc04
     End Function
