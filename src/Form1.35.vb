@@ -306,6 +306,8 @@ Partial Public Class Form1
             ' the loop top.
             If Check_EscKey("強制終了しました。", 0) = 1 Then
                 aData = vbCrLf & "■■■強制停止しました■■■" & vbCrLf & Mid(aData, 1, lStart - 1) & vbCrLf & "■■■強制停止しました■■■" & vbCrLf
+                strTmp.Insert(0, vbCrLf & "■■■強制停止しました■■■" & vbCrLf)
+                strTmp.Append(vbCrLf & "■■■強制停止しました■■■" & vbCrLf)
                 x = Len(aData) - 1
             End If
         Next
@@ -324,7 +326,7 @@ Partial Public Class Form1
 
         ' All unexpected-data findings of this call are shown together in one box.
         If fcErrMsg_ContainsText() = True Then
-            Call MsgBox(fcErrMsg_GetText(), vbCritical + vbQuestion + MsgBoxStyle.MsgBoxSetForeground)
+            Call MsgBox(fcErrMsg_GetText(), vbCritical + MsgBoxStyle.MsgBoxSetForeground)
         End If
 
         aData = strTmp.ToString
