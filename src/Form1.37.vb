@@ -70,8 +70,7 @@ Partial Public Class Form1
                 If BiblioNode Is Nothing Then
                     MsgBox("指定外形式のXMLファイルです。" & vbCrLf & _
                            "関連ファイル(xml,tifなど)を一旦削除しリスト再更新してください", MsgBoxStyle.Critical Or _
-                                                                        MsgBoxStyle.MsgBoxSetForeground Or _
-                                                                        MsgBoxStyle.Question)
+                                                                        MsgBoxStyle.MsgBoxSetForeground)
                     Exit Sub
                 End If
 
@@ -107,8 +106,7 @@ Partial Public Class Form1
                         strHanteiKouhou = "再公表"
                     Else
                         MsgBox("公報種別のデータがありません", MsgBoxStyle.Critical Or _
-                                                               MsgBoxStyle.MsgBoxSetForeground Or _
-                                                               MsgBoxStyle.Question)
+                                                               MsgBoxStyle.MsgBoxSetForeground)
                         ' The empty kind string also fails every test below, so a second message
                         ' follows.
                         strHanteiKouhou = ""
@@ -132,11 +130,11 @@ Partial Public Class Form1
                 ElseIf strHanteiKouhou = "再公表" Then
                     iHanteiKouhou = 20
                 Else
-                    ' iHanteiKouhou is not assigned on this path and keeps its initial 0, so the
-                    ' rest of the method formats the document as a 特許公報.
+                    ' An unknown kind matches none of the kind branches below, so the numbers
+                    ' are shown as stored.
                     MsgBox("エラーがあります:公報種別が判定できません", MsgBoxStyle.Critical Or _
-                           MsgBoxStyle.MsgBoxSetForeground Or _
-                           MsgBoxStyle.Question)
+                           MsgBoxStyle.MsgBoxSetForeground)
+                    iHanteiKouhou = -1
                 End If
 
                 '公開番号 2007/04/24
@@ -190,12 +188,12 @@ Partial Public Class Form1
                 xmlNodes_app = xmlDoc.SelectNodes("/jp-official-gazette/bibliographic-data/parties/jp_applicants-agents-article/jp_applicants-agents/applicant/addressbook/name")
                 For j = 0 To xmlNodes_app.Count - 1
                     If j < xmlNodes_app.Count - 1 Then
-                        ' InnerXml keeps markup and escaped entities inside a name as written, so
-                        ' an ampersand shows as &amp;. Names are joined with " ; ", and no
+                        ' InnerText drops markup and unescapes entities inside a name, so an
+                        ' ampersand shows as itself. Names are joined with " ; ", and no
                         ' applicant gives an empty list.
-                        strApp = strApp & xmlNodes_app(j).InnerXml & " ; "
+                        strApp = strApp & xmlNodes_app(j).InnerText & " ; "
                     Else
-                        strApp = strApp & xmlNodes_app(j).InnerXml
+                        strApp = strApp & xmlNodes_app(j).InnerText
                     End If
                 Next
                 ' strXmlDatKei was captured just before the applicant step, so it holds the
