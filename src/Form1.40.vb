@@ -159,7 +159,7 @@ Partial Public Class Form1
             Factory.LoadXml(aDat)
             xmlP = Factory.SelectSingleNode("/jp-official-gazette")
             If xmlP Is Nothing Then
-                MsgBox("指定外形式のXMLファイルがあります。" & vbCrLf & "PN:" & aPN, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxSetForeground, )
+                MsgBox("指定外形式のXMLファイルがあります。" & vbCrLf & "PN:" & aPN, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxSetForeground, )
                 ' This leaves every form variable holding the previous document's values.
                 Exit Sub
             End If
@@ -243,9 +243,10 @@ Partial Public Class Form1
             ElseIf sSort = "再公表" Then
                 iSort = 20
             Else
-                ' iSort keeps its last value here, starting from 0 on each call. That means an
-                ' unknown or empty kind falls into the 特許 (iSort = 0) branches below.
+                ' An unknown or empty kind matches none of the kind branches below, so
+                ' RegNo and KouNo stay "" and the application number is kept as is.
                 MsgBox("エラーがあります:公報種別が判定できません" & vbCrLf & "公報番号:" & aPN, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxSetForeground, )
+                iSort = -1
             End If
             '--以下登録・公開などデータの初期化
 
