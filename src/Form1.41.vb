@@ -369,9 +369,9 @@ Partial Public Class Form1
                 iStartS = RichTextBox1.SelectionStart
                 iLenS = RichTextBox1.SelectionLength
 
-                ' Searches from 5 characters before the match for the opening 【, and +1 moves past
-                ' it. The next line finds the index just before the closing 】.
-                iMaxStartS = RichTextBox1.Find("【", iStartS - 5, RichTextBoxFinds.None) + 1
+                ' Searches from up to 5 characters before the match for the opening 【, and +1 moves
+                ' past it. The next line finds the index just before the closing 】.
+                iMaxStartS = RichTextBox1.Find("【", Math.Max(0, iStartS - 5), RichTextBoxFinds.None) + 1
                 iMaxLengthS = RichTextBox1.Find("】", iStartS, RichTextBoxFinds.None) - 1
 
                 ' The heading span is used only when both brackets exist and the 【 is not after
