@@ -264,7 +264,7 @@ Partial Public Class Form1
 
                     ' The copy gets the box's colours because the reset below uses them as the
                     ' defaults.
-                    Dim RichTextBox1_Temp As New RichTextBox
+                    Using RichTextBox1_Temp As New RichTextBox
                     RichTextBox1_Temp.Rtf = RTBox.Rtf
                     RichTextBox1_Temp.ForeColor = RTBox.ForeColor
                     RichTextBox1_Temp.BackColor = RTBox.BackColor
@@ -329,15 +329,14 @@ Partial Public Class Form1
                                         Application.DoEvents()
                                         If Me.bHighlightOn = False Then
 
+                                            RichTextBox1_Temp.Rtf = RTBox.Rtf
                                             RichTextBox1_Temp.AppendText(vbCrLf + vbCrLf + "■■■(ハイライト処理は中止しました)■■■" + vbCrLf + vbCrLf)
-                                            ' These assignments end all three loops; the copy then
-                                            ' takes back the box's current RTF, dropping the
-                                            ' unsaved colouring.
+                                            ' These assignments end all three loops; the copy has
+                                            ' taken back the box's current RTF, dropping the
+                                            ' unsaved colouring, before the notice was added.
                                             PointP = -1
                                             iTemp = 0
                                             iTemp1 = strBufKW.Length - 1
-
-                                            RichTextBox1_Temp.Rtf = RTBox.Rtf
                                         End If
 
                                     End If
@@ -443,7 +442,7 @@ Partial Public Class Form1
                         RTBox.ScrollBars = ScrollBar_Buf
                     End If
 
-                    RichTextBox1_Temp.Dispose()
+                    End Using
                     Me.LabelDoingHLight.Text = ""
 
                     Exit Sub
@@ -663,7 +662,7 @@ Partial Public Class Form1
                 Next
 
                 If ((Me.sTxtKE_Word(0) <> "") Or (Me.sTxtKE_Word(1) <> "")) And Me.bHighlightOn = True Then
-                    Dim RichTextBox1_Temp As New RichTextBox
+                    Using RichTextBox1_Temp As New RichTextBox
 
                     RichTextBox1_Temp.Rtf = RTBox.Rtf
                     RichTextBox1_Temp.ForeColor = RTBox.ForeColor
@@ -717,7 +716,7 @@ Partial Public Class Form1
                     RTBox.Rtf = RichTextBox1_Temp.Rtf
                     RTBox.Update()
                     RTBox.ScrollBars = ScrollBar_Buf
-                    RichTextBox1_Temp.Dispose()
+                    End Using
                 End If
 
 
@@ -773,8 +772,8 @@ Partial Public Class Form1
             Else
                 strBufRTF = Mid$(sArgText1, iTemp, Len("0"))
             End If
+            If strBufRTF = "" Then strBufRTF = Mid$(sArgText1, iTemp, Len("0"))
             strBuf1 = strBuf1 + sArgHeader + strBufRTF + sArgTail
-            ' sFcTxt_RtfOneWord must return at least one character, or this loop never advances.
             iTemp = iTemp + Len(strBufRTF)
         Loop
 
