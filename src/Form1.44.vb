@@ -64,9 +64,10 @@ Partial Public Class Form1
                 End If
 
                 If sWord1 = sWord2 Then
+                    If sWord1 = "" Then sWord1 = Mid$(S1, iDim1, Len("0"))
                     stb.Append(sWord1)
                     iDim1 = iDim1 + Len(sWord1)
-                    iDim2 = iDim2 + Len(sWord2)
+                    iDim2 = iDim2 + Len(sWord1)
                 Else
                     If Mid(sWord1, 1, Len("\'")) = "\'" Then 'デフォルトの漢字
                         iFind = InStr(Mid(S2, iDim2), sWord1)
@@ -112,7 +113,7 @@ Partial Public Class Form1
                             If Mid(S1, iDim1_, Len("\'")) = "\'" Then
                                 sWord1 = Mid$(S1, iDim1_, Len("\'00\'00"))      '
                             ElseIf Mid(S1, iDim1_, Len("\")) = "\" Then
-                                sWord1 = sFcTxt_RtfOneWord(Mid$(S1, iDim1, Len("\cf0\highlight1")))      'これぐらいあればいいかなと
+                                sWord1 = sFcTxt_RtfOneWord(Mid$(S1, iDim1_, Len("\cf0\highlight1")))      'これぐらいあればいいかなと
                             Else
                                 sWord1 = Mid$(S1, iDim1_, Len("0"))      '
                             End If
@@ -120,7 +121,7 @@ Partial Public Class Form1
                             If Mid(S2, iDim2_, Len("\'")) = "\'" Then
                                 sWord2 = Mid$(S2, iDim2_, Len("\'00\'00"))      '
                             ElseIf Mid(S2, iDim2_, Len("\")) = "\" Then
-                                sWord2 = sFcTxt_RtfOneWord(Mid$(S2, iDim2, Len("\cf0\highlight1")))      'これぐらいあればいいかなと
+                                sWord2 = sFcTxt_RtfOneWord(Mid$(S2, iDim2_, Len("\cf0\highlight1")))      'これぐらいあればいいかなと
                             Else
                                 sWord2 = Mid$(S2, iDim2_, Len("0"))      '
                             End If
@@ -188,6 +189,12 @@ Partial Public Class Form1
                         If k < 12 Then
                             Dim sWord As String '20120505
                             sWord = "注意"
+                            stb.Append("00000000000000000000000000000000000000000000000000000000")
+                            stb.Append(Mid$(S1, iDim1))
+                            stb.Append("11111111111111111111111111111111111111111111111111111111")
+                            stb.Append(Mid$(S2, iDim2))
+                            iDim1 = Len(S1) + 1
+                            iDim2 = Len(S2) + 1
                         End If
                     End If
                 End If
@@ -424,8 +431,7 @@ Partial Public Class Form1
         sTmp = Replace(sTmp, "\b\i\'8f\'e3\'8b\'4c\b0\i0", "\'8f\'e3\'8b\'4c", 1, -1, vbBinaryCompare)
         sTmp = Replace(sTmp, "\b\i\'8a\'59\b0\i0", "\'8a\'59", 1, -1, vbBinaryCompare)
 
-        '\b\'93\'96\'8a\'59\b0
-        sTmp = Replace(sTmp, "\b\i\'93\'96\'8a\'59\b0\i0", "\'93\'96\b\'8a\'59\b0", 1, -1, vbBinaryCompare)
+        sTmp = Replace(sTmp, "\b\i\'93\'96\'8a\'59\b0\i0", "\'93\'96\'8a\'59", 1, -1, vbBinaryCompare)
 
         RichTextBox1.Rtf = sTmp
     End Sub
