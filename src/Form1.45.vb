@@ -163,10 +163,12 @@ Partial Public Class Form1
             If (aOpt And 2) = 2 Then
                 If arrWordMain.Count < 2 Then
                     MsgBox("複合語検索の語数は２語以上です", vbInformation Or vbMsgBoxSetForeground)
+                    Me.Cursor = System.Windows.Forms.Cursors.Default
                     Exit Sub
                 End If
                 If RTBox.Name <> RichTextBox1.Name Then
                     MsgBox("現在、複合語検索は「全文」のみ利用可能です", vbInformation Or vbMsgBoxSetForeground)
+                    Me.Cursor = System.Windows.Forms.Cursors.Default
                     Exit Sub
                 Else
                     ' Compound mode keeps the second word in sDainiWord and searches only the
@@ -179,6 +181,7 @@ Partial Public Class Form1
             If (aOpt And 4) = 4 Then
                 If InStr(sFindWord, "  ") > 0 Then
                     MsgBox("連続する空白の検索はできません", vbInformation Or vbMsgBoxSetForeground)
+                    Me.Cursor = System.Windows.Forms.Cursors.Default
                     Exit Sub
                 Else
                     ' Phrase mode searches the whole normalized string, spaces included, as one
