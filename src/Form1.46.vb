@@ -117,7 +117,7 @@ Partial Public Class Form1
           '全文読込
           sText = fc_GetInnerString(curString, "<SDO EDJ>", "</SDO>") & " " _
                 & fc_GetInnerString(curString, "<SDO DRJ>", "</SDO>") & " " _
-                & fc_GetInnerString(curString, "<SDO DEJ>", "</SDO>")
+                & fc_GetInnerString(curString, "<SDO DEJ>", "</SDO>") & " "
           sText = sText _
                 & fc_GetInnerString(curString, "<SDO ABJ>", "</SDO>") & " " _
                 & fc_GetInnerString(curString, "<SDO CLJ>", "</SDO>")
