@@ -154,8 +154,8 @@ Partial Public Class Form1
                 '    番号:文献群に表示する場合、基本項目から取得
                 Dim aFindAll(5) As Boolean
                 Dim bFindTxt_All As Boolean = True
-                ' When several text-field entries reach the block at 317, the last one decides
-                ' this flag. A JP_SGML 全文 entry placed after a 発明の名称 entry sets it back to False.
+                ' When several text-field entries reach the block at 317, any one that sets this
+                ' flag to True keeps it True. A later 全文 entry does not set it back to False.
                 Dim bFind_Page As Boolean = False
 
                 ' The claim, abstract, title and applicant cases read the form-level sTxtPat_
@@ -173,6 +173,7 @@ Partial Public Class Form1
                     sKeyword = Replace(sKeyword, "    ", " ")
                     sKeyword = Replace(sKeyword, "   ", " ")
                     sKeyword = Replace(sKeyword, "  ", " ")
+                    sKeyword = Trim(sKeyword)
                     asKeywordSplit = Split(sKeyword, " ")
                     asTabooSplit = Split(aTaboo(j), " ")
                     Select Case aArea(j)
@@ -348,14 +349,14 @@ Partial Public Class Form1
                             ElseIf (sGxmlType = "JP_SGML") Then
                                 'タグでGxml版変換してもずれるので頁分割時は全部検索。
                                 If (aArea(j) = "全文") Or (aArea(j) = "クレーム・要約") Then
-                                    bFind_Page = False
+                                    bFind_Page = bFind_Page
                                 Else
                                     bFind_Page = True
                                 End If
                             ElseIf (sGxmlType = "JP_OLD") Then
                                 '全文のみ検索。
                                 If (aArea(j) = "全文") Then
-                                    bFind_Page = False
+                                    bFind_Page = bFind_Page
                                 Else
                                     bFind_Page = True
                                 End If
