@@ -204,18 +204,18 @@ Partial Public Class Form1
 
         Public wEffects As Short
 
-        Public dxStartIndent As IntPtr
-        Public dxRightIndent As IntPtr
+        Public dxStartIndent As Integer
+        Public dxRightIndent As Integer
 
-        Public dxOffset As IntPtr
+        Public dxOffset As Integer
         Public wAlignment As Short
 
         Public cTabCount As Short
-        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=32)> Public rgxTabs() As IntPtr
+        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=32)> Public rgxTabs() As Integer
 
-        Public dySpaceBefore As IntPtr
-        Public dySpaceAfter As IntPtr
-        Public dyLineSpacing As IntPtr
+        Public dySpaceBefore As Integer
+        Public dySpaceAfter As Integer
+        Public dyLineSpacing As Integer
 
         Public sStyle As Short                              '段落スタイルコードを指定します。
         Public bLineSpacingRule As Byte                     '行間隔の指定方法を定数で指定します。
