@@ -50,7 +50,7 @@ Partial Public Class Form1
             Dim aUserDat2() As String = Nothing
             iReturn = 0
             If (System.IO.File.Exists(aFileList)) Then
-                Dim objSR As New System.IO.StreamReader _
+                Using objSR As New System.IO.StreamReader _
                     (aFileList, System.Text.Encoding.GetEncoding("Shift_JIS"))
                 Dim iNxEnd As Integer = 0
                 Dim iNxStart As Integer = 0
@@ -137,6 +137,7 @@ Partial Public Class Form1
 
                 Loop Until sLine Is Nothing
                 objSR.Close()
+                End Using
 
                 aSerial = Split(sSerial, ControlChars.NewLine)
                 aPatent = Split(sPatentNumber, ControlChars.NewLine)
