@@ -383,11 +383,12 @@ Partial Public Class Form1
                 ' The PDF is started through the shell with the "Open" verb, so it opens in
                 ' whatever program Windows has registered for the extension. A failure there only
                 ' shows a message.
-                Dim newProcess = New System.Diagnostics.Process
-                newProcess.StartInfo.FileName = aFile
-                newProcess.StartInfo.Verb = "Open"
-                newProcess.StartInfo.CreateNoWindow = True
-                newProcess.Start()
+                Using newProcess As New System.Diagnostics.Process
+                    newProcess.StartInfo.FileName = aFile
+                    newProcess.StartInfo.Verb = "Open"
+                    newProcess.StartInfo.CreateNoWindow = True
+                    newProcess.Start()
+                End Using
             Catch ex As Exception
                 MsgBox("PDFが開けません。")
             End Try
@@ -485,11 +486,11 @@ Partial Public Class Form1
 
         ''px_Allは変更
 
-        If DataGridView1.Rows(iNewListCurrent).Cells(3).Value.ToString = "px_All" Then
+        If Convert.ToString(DataGridView1.Rows(iNewListCurrent).Cells(3).Value) = "px_All" Then
             ' Only the type "px_All" is rewritten. A PDF present with the browser visible gives
             ' "px_Pdf". A missing PDF gives "---" when the browser is visible and "px_Xml" when it
             ' is not. A PDF present with the browser hidden leaves "px_All" as it is.
-            If System.IO.File.Exists(sGazDirPdf & DataGridView1.Rows(iNewListCurrent).Cells(5).Value.ToString & ".pdf") = True Then
+            If System.IO.File.Exists(sGazDirPdf & Convert.ToString(DataGridView1.Rows(iNewListCurrent).Cells(5).Value) & ".pdf") = True Then
                 If WebBrowserLeft.Visible = True Then
                     DataGridView1.Rows(iNewListCurrent).Cells(3).Value = "px_Pdf"
                 End If
