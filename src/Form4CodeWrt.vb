@@ -21,6 +21,7 @@ Public Class Form4CodeWrt
 
     Private testCheckBoxs() As CheckBox
     Private testLabels() As Label
+    Private testToolTips As New System.Collections.Generic.List(Of ToolTip)
 
     Public intPupBxCnt As Integer
     Public intChkBxCnt As Integer
@@ -166,7 +167,7 @@ Public Class Form4CodeWrt
 
         If System.IO.File.Exists(line) Then
             ' The code file is read as Shift-JIS.
-            Dim file1 As New System.IO.StreamReader(line, System.Text.Encoding.GetEncoding("Shift-JIS"))
+            Using file1 As New System.IO.StreamReader(line, System.Text.Encoding.GetEncoding("Shift-JIS"))
             intGrdBxCnt = 0
             ReDim sGrdId(0)(0)
             ReDim sGrdInfo(0)(0)
@@ -180,10 +181,10 @@ Public Class Form4CodeWrt
                     ' A line "Grid,name,id1,info1,id2,info2" has 6 fields and gives (6-2)/2 = 2
                     ' items, upper bound 1. With only "Grid,name" the bound is -1 and the group is
                     ' empty. Lines whose first field is not "Grid" are skipped.
-                    ReDim Preserve sGrdId(intGrdBxCnt)(0 To CInt((strWords.Count - 2) / 2 - 1))
-                    ReDim Preserve sGrdInfo(intGrdBxCnt)(0 To CInt((strWords.Count - 2) / 2 - 1))
-                    ReDim Preserve iGrdCBNo(intGrdBxCnt)(0 To CInt((strWords.Count - 2) / 2 - 1))
-                    For a = 0 To CInt((strWords.Count - 2) / 2 - 1)  'StringのCount
+                    ReDim Preserve sGrdId(intGrdBxCnt)(0 To (strWords.Count - 2) \ 2 - 1)
+                    ReDim Preserve sGrdInfo(intGrdBxCnt)(0 To (strWords.Count - 2) \ 2 - 1)
+                    ReDim Preserve iGrdCBNo(intGrdBxCnt)(0 To (strWords.Count - 2) \ 2 - 1)
+                    For a = 0 To (strWords.Count - 2) \ 2 - 1  'StringのCount
                         sGrdId(intGrdBxCnt)(a) = strWords(2 + 2 * a + 0)
                         sGrdInfo(intGrdBxCnt)(a) = strWords(2 + 2 * a + 1)
                         ' Running checkbox index across all groups, used later to address
@@ -196,6 +197,7 @@ Public Class Form4CodeWrt
                 End If
             Loop
             file1.Close()
+            End Using
         End If
 
         '==============
@@ -226,11 +228,11 @@ Public Class Form4CodeWrt
                 testLabels(i).Name = "L" & i.ToString
                 testLabels(i).Text = "----" & sGrdName(i) & "----"
                 testLabels(i).Size = New System.Drawing.Size(150, 16)
-                testLabels(i).Location = New System.Drawing.Point(20 + iPointX, iPointY + 20)
                 If iPointY - 20 + 40 > iHeightMax Then
                     iPointX = iPointX + 150
                     iPointY = 10
                 End If
+                testLabels(i).Location = New System.Drawing.Point(20 + iPointX, iPointY + 20)
                 For a = 0 To sGrdId(i).Count - 1
                     testCheckBoxs(iChkBoxXCnt + a) = New System.Windows.Forms.CheckBox
                     testCheckBoxs(iChkBoxXCnt + a).Name = "GB" & i.ToString & "-" & a.ToString
@@ -245,6 +247,7 @@ Public Class Form4CodeWrt
                     testCheckBoxs(iChkBoxXCnt + a).AutoCheck = False
                     testCheckBoxs(iChkBoxXCnt + a).Enabled = True   '下の処理をさせるため
                     Dim tp As New ToolTip
+                    testToolTips.Add(tp)
                     tp.SetToolTip(testCheckBoxs(iChkBoxXCnt + a), sGrdId(i)(a) & ":" & sGrdInfo(i)(a))
 
                     AddHandler testCheckBoxs(iChkBoxXCnt + a).CheckedChanged, AddressOf CheckBoxX_CheckedChanged
@@ -279,9 +282,15 @@ Public Class Form4CodeWrt
         For i = Me.Controls.Count - 1 To 0 Step -1
             If Me.Controls(i).GetType.Equals(GetType(System.Windows.Forms.CheckBox)) _
             Or Me.Controls(i).GetType.Equals(GetType(System.Windows.Forms.Label)) Then
-                Me.Controls.Remove(Me.Controls(i))
+                Dim c As Control = Me.Controls(i)
+                Me.Controls.Remove(c)
+                c.Dispose()
             End If
         Next
+        For Each tp As ToolTip In testToolTips
+            tp.Dispose()
+        Next
+        testToolTips.Clear()
     End Sub
 
     Private Sub CheckBoxX_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
