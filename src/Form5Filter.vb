@@ -76,7 +76,7 @@ Public Class Form5Filter
                 ' This is also reached when no history record matched, because the lookup then
                 ' clears every area and word; aInfo keeps the lines already built.
                 If p2 = "" Then
-                    MsgBox("フィルタ履歴データ取得失敗しました", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxSetForeground)
+                    MsgBox("フィルタ履歴データ取得失敗しました", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxSetForeground)
                     Exit Sub
                 End If
                 ' Only "o" counts as include (○); any other mode character shows as exclude (×).
