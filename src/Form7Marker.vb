@@ -263,6 +263,18 @@ Public Class Form7Marker
         Return iRtn
     End Function
 
+    Private Function fCheckOtherMarkArea(ByVal iArgPos As Long, ByVal iArgLen As Long, ByVal iArgSkip As Integer) As Boolean
+        Dim i As Integer
+        For i = 0 To iMarkedCount - 1
+            If i <> iArgSkip And 0 <= oMarkedData(i).iStart Then
+                If oMarkedData(i).iStart <= iArgPos + iArgLen And iArgPos <= oMarkedData(i).iStart + oMarkedData(i).iLen Then
+                    Return True
+                End If
+            End If
+        Next
+        Return False
+    End Function
+
     ''' <summary>
     ''' Repaints every mark, then restores the main selection.
     ''' </summary>
@@ -439,7 +451,7 @@ Public Class Form7Marker
             Dim sDataAll As String
             Dim oDoc As XmlDocument
             Dim oNodeSet As XmlNodeList
-            Dim iCnt As Integer
+            Dim iCnt As Integer = -1
             Try
                 Dim oTextReader As StreamReader = New StreamReader(sFileLoad, System.Text.Encoding.GetEncoding("SJIS"))
                 sDataAll = oTextReader.ReadToEnd()
@@ -467,6 +479,10 @@ Public Class Form7Marker
                 End If
             Catch ex As Exception
                 sDataAll = ""
+                If 0 <= iCnt Then
+                    iMarkedCount = iCnt
+                    ReDim Preserve oMarkedData(iCnt - 1)
+                End If
                 MsgBox("例外エラー：ファイルの読み込みに失敗しました。再度、読み直しで可能な場合もあります。(競合)", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxSetForeground)
             End Try
         Else
@@ -587,7 +603,7 @@ Public Class Form7Marker
 
     Private Sub Btn_ChgSelection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_ChgSelection.Click
         Dim sMainText As String
-        Dim iStartPos As Long
+        Dim iStartPos As Long = -1
         Dim iLen As Long
         If 0 <> iMarkedCount Then
             ' The mark changes only when the edited text differs in length from the mark. Equal
@@ -609,6 +625,7 @@ Public Class Form7Marker
                 If iStartPos = 0 Then
                     MsgBox("該当箇所がありません。選択し直してください。")
                     subSetText_RichTextBox71()
+                    iStartPos = -1
                 Else
                     ' The two iStart terms cancel, leaving InStr minus one.
                     iStartPos = oMarkedData(iCurrentRow).iStart + iStartPos - 1 - oMarkedData(iCurrentRow).iStart
@@ -616,6 +633,11 @@ Public Class Form7Marker
                     ' This only warns; the first occurrence is used either way.
                     If 0 < InStr(sTemp, RichTextBox71.Text) Then
                         MsgBox("複数の該当箇所のうち、１個目を選択しました。確認してください。")
+                    End If
+                    If fCheckOtherMarkArea(iStartPos, iLen, iCurrentRow) = True Then
+                        MsgBox("既に登録されています")
+                        iStartPos = -1
+                        subSetText_RichTextBox71()
                     End If
                 End If
             Else
@@ -628,7 +650,7 @@ Public Class Form7Marker
                 iLen = 0
             End If
         End If
-        If 0 < iStartPos Then
+        If 0 <= iStartPos Then
             Call subPaintClearOneMark_Form1(oMarkedData(iCurrentRow).iStart, oMarkedData(iCurrentRow).iLen, oMarkedData(iCurrentRow).iColorKind)
             oMarkedData(iCurrentRow).iStart = iStartPos
             oMarkedData(iCurrentRow).iLen = iLen
@@ -680,6 +702,9 @@ Public Class Form7Marker
             MsgBox("追加する範囲を「全文」タグ中から選択して下さい。")
             Exit Sub
         End If
+        If iCurrentRow < 0 Or iMarkedCount <= iCurrentRow Then
+            Exit Sub
+        End If
         ' Builds in RichTextBox71 the range covering both the current mark and the main selection.
         ' The mark itself changes only when Btn_ChgSelection is pressed. Example for the first
         ' case: a mark at 10 with length 5 and a selection at 7 with length 4 give Mid from 8 for
@@ -693,8 +718,8 @@ Public Class Form7Marker
             End If
         Else
             ' When the selection starts at or after the mark, the range runs from the mark start
-            ' to the selection end.
-            RichTextBox71.Text = Mid(oForm1.RichTextBox1.Text, oMarkedData(iCurrentRow).iStart + 1, oForm1.RichTextBox1.SelectionStart + oForm1.RichTextBox1.SelectionLength - oMarkedData(iCurrentRow).iStart)
+            ' to the later of the selection end and the mark end.
+            RichTextBox71.Text = Mid(oForm1.RichTextBox1.Text, oMarkedData(iCurrentRow).iStart + 1, Math.Max(oForm1.RichTextBox1.SelectionStart + oForm1.RichTextBox1.SelectionLength, oMarkedData(iCurrentRow).iStart + oMarkedData(iCurrentRow).iLen) - oMarkedData(iCurrentRow).iStart)
         End If
     End Sub
 

@@ -392,6 +392,11 @@ Public Class TextPaneTests
                             Mark.Btn_DelItem.PerformClick()
                         End Sub)
             Assert.Empty(Marks())
+            ' 貼り付け with no mark left does nothing.
+            TestApp.Run(Sub()
+                            f.RichTextBox1.Select(at, 4)
+                            Mark.貼り付けToolStripMenuItem.PerformClick()
+                        End Sub)
             Assert.Empty(TestApp.Messages)
         Finally
             Done()
