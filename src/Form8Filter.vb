@@ -573,6 +573,7 @@ Public Class Form8Filter
                         If InStr(sTemp2, vbCrLf & sTempWord & vbCrLf) = 0 Then
                             'キーワード登録がなく、条件の文字列が登録なしの場合登録
                             sTemp1 = sTemp1 & sTempWord & vbCrLf
+                            sTemp2 = vbCrLf & sTemp1
                         End If
                     Next
                     For iTempi = 0 To f_column.sWord2.Count - 1
@@ -580,6 +581,7 @@ Public Class Form8Filter
                         If InStr(sTemp2, vbCrLf & sTempWord & vbCrLf) = 0 Then
                             'キーワード登録がなく、条件の文字列が登録なしの場合登録
                             sTemp1 = sTemp1 & sTempWord & vbCrLf
+                            sTemp2 = vbCrLf & sTemp1
                         End If
                     Next
 
@@ -598,6 +600,7 @@ Public Class Form8Filter
                         If InStr(sTemp2, vbCrLf & sTempWord & vbCrLf) = 0 Then
                             'キーワード登録がなく、条件の文字列が登録なしの場合登録
                             sTemp1 = sTemp1 & sTempWord & vbCrLf
+                            sTemp2 = vbCrLf & sTemp1
                         End If
                     Next
                     For iTempi = 0 To f_column.sExcept2.Count - 1
@@ -605,6 +608,7 @@ Public Class Form8Filter
                         If InStr(sTemp2, vbCrLf & sTempWord & vbCrLf) = 0 Then
                             'キーワード登録がなく、条件の文字列が登録なしの場合登録
                             sTemp1 = sTemp1 & sTempWord & vbCrLf
+                            sTemp2 = vbCrLf & sTemp1
                         End If
                     Next
                     Form1.subKeyErase_Set(0, sTemp1)
