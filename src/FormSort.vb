@@ -63,7 +63,7 @@ Public Class FormSort
         Dim iLoop As Integer
 
         If Form1.DataGridView1.RowCount = 0 Then
-            MsgBox("複数キーソート：行データがありません", MsgBoxStyle.Question + MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxSetForeground)
+            MsgBox("複数キーソート：行データがありません", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxSetForeground)
             Exit Sub
         End If
         '他の処理中（ソート中、フィルタ中など）は並び替えない
