@@ -149,7 +149,7 @@ Partial Public Class Form1
         ' iWinSizeH is reused here for the first splitter. The value is applied only if it fits
         ' the container height.
         iWinSizeH = CInt(Val(wk_doc.SelectSingleNode("/GAZ/Form/Split1").InnerText))
-        If SplitContainer1.Size.Height >= iWinSizeH Then
+        If SplitContainer1.Size.Height - SplitContainer1.SplitterWidth - SplitContainer1.Panel2MinSize >= iWinSizeH Then
             SplitContainer1.SplitterDistance = iWinSizeH
         End If
         iSplitterTxt = CInt(Val(wk_doc.SelectSingleNode("/GAZ/Form/Split2Txt").InnerText))
