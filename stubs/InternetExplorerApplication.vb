@@ -1,6 +1,6 @@
 '--------------------------------------------------------------------------------------------
 ' Stand-in for Internet Explorer's automation object (COM ProgId "InternetExplorer.Application",
-' Windows only). The family 詳細 menu (Form1.22.vb, subFam_MenuViewAll_Select) makes it with
+' Windows only). The family 詳細 menu (Form1.PdfDropFamily.vb, subFam_MenuViewAll_Select) makes it with
 ' CreateObject("InternetExplorer.application") and uses only Visible and Navigate(path).
 ' Here Navigate shows the page the plainest way: a window titled with the page's path that
 ' holds the file's text. No browser is rebuilt.

@@ -9,7 +9,7 @@ Imports WindowsApplication1
 Public Class HighlightTests
     Private Const TEXT_BODY As String = "A lens unit with a lens and a lens holder. A prism is not used."
 
-    ''' <summary>The pane text and the snapshot the display takes of it (Form1.10.vb).</summary>
+    ''' <summary>The pane text and the snapshot the display takes of it (Form1.DocumentDisplay.vb).</summary>
     Private Shared Sub ShowText(f As Form1)
         TestApp.Run(Sub()
                         f.RichTextBox1.Text = Form1.TEXT_START & TEXT_BODY & Form1.TEXT_FINAL
