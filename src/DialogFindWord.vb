@@ -137,9 +137,9 @@ Public Class DialogFindWord
 
     Private Sub DialogFindWord_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Button3_Click(sender, e)
-        ' Every close attempt runs the Cancel path first. Unless iMainMode1 is 90 the close is
-        ' cancelled, so the form stays alive, hidden, and keeps sLogWord for the next Show.
-        If Form1.iMainMode1 <> 90 Then
+        ' Every close attempt runs the Cancel path first. Unless iMainMode1 is STATE90_Exit the close
+        ' is cancelled, so the form stays alive, hidden, and keeps sLogWord for the next Show.
+        If Form1.iMainMode1 <> Form1.STATE90_Exit Then
             e.Cancel = True
         End If
     End Sub

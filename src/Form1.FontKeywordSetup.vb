@@ -505,7 +505,7 @@ Partial Public Class Form1
 
     Private Sub ComboBoxHLightMode_SelectedValueChanged()
         ' Any item other than "普通" selects mode 1.
-        If ComboBoxHLightMode.SelectedItem = "普通" Then
+        If ComboBoxHLightMode.SelectedItem = C_HL_NAME_TXT_NORMAL Then
             iTxt_ModeHighlight = 0
         Else
             iTxt_ModeHighlight = 1

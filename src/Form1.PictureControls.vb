@@ -183,7 +183,7 @@ Partial Public Class Form1
 	Private Sub SplitContainer3_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SplitContainer3.SizeChanged
 
 		' The row-based and auto counts depend on panel size, so they are recomputed on resize.
-		If bCntr_SplitOpe = True AndAlso iMainMode1 = 20 Then
+		If bCntr_SplitOpe = True AndAlso iMainMode1 = STATE20_Watch Then
 			subPic_SetPagePicCount(sPicPagePicCount)
 		End If
 

@@ -113,7 +113,7 @@ Public Class Form4CodeWrt
     Private Sub Form4_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         'Formを閉じる時、位置を保存
-        If Form1.iMainMode1 = 90 Then Exit Sub   '終了処理中は位置保存しない
+        If Form1.iMainMode1 = Form1.STATE90_Exit Then Exit Sub   '終了処理中は位置保存しない
         iForm4State = EnForm4Mode.Ready
         Form1.iCodeFormH = Me.Height
         Form1.iCodeFormW = Me.Width
