@@ -108,8 +108,8 @@ Partial Public Class Form1
                     Else
 
                         sErrMsg = sErrMsg & "ファイルが消えている:" & sCurTxtFile & "." & sCurTxtSort & vbCrLf
-                        ' Marking the row "---" sends it to sGrp through the page-split branch at
-                        ' 320, instead of to the no-match group.
+                        ' Marking the row "---" sends it to sGrp through the page-split branch
+                        ' (bFind_Page), instead of to the no-match group.
                         sCurTxtSort = "---"
                         s = ""
                     End If
@@ -154,7 +154,7 @@ Partial Public Class Form1
                 '    番号:文献群に表示する場合、基本項目から取得
                 Dim aFindAll(5) As Boolean
                 Dim bFindTxt_All As Boolean = True
-                ' When several text-field entries reach the block at 317, any one that sets this
+                ' When several text-field entries reach the gxml-type block, any one that sets this
                 ' flag to True keeps it True. A later 全文 entry does not set it back to False.
                 Dim bFind_Page As Boolean = False
 
@@ -348,18 +348,10 @@ Partial Public Class Form1
                                 bFind_Page = True
                             ElseIf (sGxmlType = "JP_SGML") Then
                                 'タグでGxml版変換してもずれるので頁分割時は全部検索。
-                                If (aArea(j) = "全文") Or (aArea(j) = "クレーム・要約") Then
-                                    bFind_Page = bFind_Page
-                                Else
-                                    bFind_Page = True
-                                End If
+                                If Not ((aArea(j) = "全文") Or (aArea(j) = "クレーム・要約")) Then bFind_Page = True
                             ElseIf (sGxmlType = "JP_OLD") Then
                                 '全文のみ検索。
-                                If (aArea(j) = "全文") Then
-                                    bFind_Page = bFind_Page
-                                Else
-                                    bFind_Page = True
-                                End If
+                                If aArea(j) <> "全文" Then bFind_Page = True
                             End If
                         End If
 
