@@ -100,7 +100,7 @@ Partial Public Class Form1
         Dim curStrm As IO.StreamReader
         Dim curString As String
 
-        ' All three formats are read as EUC-JP.
+        ' txt and xml are read as EUC-JP, gxml (below) as UTF-8.
         curStrm = New IO.StreamReader(sCurTxtFile & "." & sCurTxtSort, System.Text.Encoding.GetEncoding("EUC-JP"))
         '全文読み込み()
         curString = curStrm.ReadToEnd

@@ -28,7 +28,7 @@ Partial Public Class Form1
 
     Private bState_ColorMark As Boolean
     ''' <summary>
-    ''' Must be assigned before subKeyWord_HighLight123 runs, since SyncLock on Nothing throws. The
+    ''' Created here, as subKeyWord_HighLight123 locks it and SyncLock on Nothing throws. The
     ''' lock is re-entrant on the same thread, so it does not block a second run started from inside
     ''' Application.DoEvents.
     ''' </summary>

@@ -131,7 +131,7 @@ Partial Public Class Form1
                     iHanteiKouhou = 20
                 Else
                     ' An unknown kind matches none of the kind branches below, so the numbers
-                    ' are shown as stored.
+                    ' are shown as plain numbers.
                     MsgBox("エラーがあります:公報種別が判定できません", MsgBoxStyle.Critical Or _
                            MsgBoxStyle.MsgBoxSetForeground)
                     iHanteiKouhou = -1
