@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports WindowsApplication1
 
 ''' <summary>
-''' Showing a document (jobs 6-8) on tests/data/docs. Row 0 is an SGML .txt gazette whose .img
+''' Showing a document on tests/data/docs. Row 0 is an SGML .txt gazette whose .img
 ''' holds 図１, 図２ and 表１ (320x440, 440x320, 300x200); row 1 an .xml gazette whose .tif holds
 ''' 図２ (400x300) before 図１ (300x400); row 2 a .gxml with its PDF (px_All); row 3 a PDF only
 ''' (pdf); row 4 a WO number whose PDF is found by pattern (---). Mono's RichTextBox drops the
@@ -118,7 +118,7 @@ Public Class DocumentTests
             ClickPicMenu(f.ToolStripMenuItem1)                         ' the parent item itself: no box
             Assert.Empty(TestApp.Messages)
             TestApp.Run(Sub() f.ToolStripMenuItem_ThumCount_3Row.PerformClick())   ' three rows of 121 px cells
-            Assert.Equal(CInt(Int(TestApp.Get(Function() f.SplitContainer3.Panel2.ClientSize.Width) / 121)) * 3, f.iPicThumCount)
+            Assert.Equal((TestApp.Get(Function() f.SplitContainer3.Panel2.ClientSize.Width) \ 121) * 3, f.iPicThumCount)
             ClickPic(1 + 2 * 121 + 100, 60)                            ' third cell (the fourth of 101 px cells)
             Assert.Equal("[3/3] 【表１】", Caption)
 

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports WindowsApplication1
 
 ''' <summary>
-''' List editing, filters, the family page and keys (jobs 17, 19, 20, 22, 23) on tests/data/edit:
+''' List editing, filters, the family page and keys on tests/data/edit:
 ''' rows 0001 (a PDF, no text; checked; memo ナノ粒子メモ; family page), 0002 (txt with ナノ粒子;
 ''' memo 普通メモ) and 0003 (txt with ばね; memo ナノ含むメモ).
 ''' </summary>

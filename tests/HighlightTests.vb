@@ -1,7 +1,7 @@
 Imports WindowsApplication1
 
 ''' <summary>
-''' Highlighting (job 10): the ハイライト設定 dialog, the ハイライト check box, the settings in config.xml,
+''' Highlighting: the ハイライト設定 dialog, the ハイライト check box, the settings in config.xml,
 ''' and the rules of subKeyWord_HighLight (hit-limit prompt, erase list, filter words in slot 7).
 ''' Mono's RichTextBox keeps no document text through the display's RTF markers, so the tests put
 ''' the text the display would show into the panes themselves (ShowText).

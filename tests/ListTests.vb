@@ -1,7 +1,7 @@
 Imports WindowsApplication1
 
 ''' <summary>
-''' Jobs 1-5 (start-up with a list, 上書き保存 and the periodic backup, CSV保存, TRV save/load, exit)
+''' Start-up with a list, 上書き保存 and the periodic backup, CSV保存, TRV save/load and exit,
 ''' and the bibliographic members, on tests/data/list: a two-row list (row 1 a px_Xml document
 ''' with txt\JP2020000222A.gxml, row 2 a txt document with the SGML txt\JP2019000111A.txt) whose
 ''' lst\checksum.xml holds PCheck1 = (XOR of every character of the 公報番号 fields) Xor 7.

@@ -25,8 +25,8 @@ Public Class TextPaneTests
     ''' <summary>
     ''' Starts the program on tests/data/text and shows row 1 by selecting it.
     ''' Mono's RichTextBox drops all text after the display's hidden markers (\v) and garbles
-    ''' characters above 255 on every Rtf round trip (../shared/HOST-NOTES.md), so the panes would
-    ''' be empty here. The text each pane is given is recorded and put back as Windows keeps it,
+    ''' characters above 255 on every Rtf round trip (README: What Mono here cannot show), so the
+    ''' panes would be empty here. The text each pane is given is recorded and put back as Windows keeps it,
     ''' and the code's RTF snapshots are made of it in a form Mono reads (\uN).
     ''' </summary>
     Private Sub ShowDoc()
@@ -78,7 +78,7 @@ Public Class TextPaneTests
                 sb.Append("\par" & vbLf)
             ElseIf c = vbCr Then
             ElseIf AscW(c) > 127 OrElse c = "\"c OrElse c = "{"c OrElse c = "}"c Then
-                sb.Append("\u" & CShort(If(AscW(c) > 32767, AscW(c) - 65536, AscW(c))) & "?")
+                sb.Append("\u" & If(AscW(c) > 32767, AscW(c) - 65536, AscW(c)) & "?")
             Else
                 sb.Append(c)
             End If
