@@ -240,13 +240,14 @@ Public Class Form7Marker
     ''' Returns the index of the first mark that overlaps the range iArgPos to iArgPos+iArgLen, or
     ''' -1. Both ends are inclusive, so touching counts: a mark at 10 with length 5 matches
     ''' positions 10 to 15. With iArgLen 0 it tests a single position. Setting i to the last index
-    ''' ends the loop at the first hit.
+    ''' ends the loop at the first hit. The mark iArgSkip, if given, is left out.
     ''' </summary>
-    Public Function fCheckMarkedDataArea(ByVal iArgPos As Long, ByVal iArgLen As Long) As Integer
+    Public Function fCheckMarkedDataArea(ByVal iArgPos As Long, ByVal iArgLen As Long, Optional ByVal iArgSkip As Integer = -1) As Integer
         Dim iRtn As Integer = -1
         Dim i As Integer
         For i = 0 To iMarkedCount - 1
-            If oMarkedData(i).iStart <= iArgPos And iArgPos <= oMarkedData(i).iStart + oMarkedData(i).iLen Then
+            If i = iArgSkip Then
+            ElseIf oMarkedData(i).iStart <= iArgPos And iArgPos <= oMarkedData(i).iStart + oMarkedData(i).iLen Then
                 iRtn = i
                 i = iMarkedCount - 1
             ElseIf oMarkedData(i).iStart <= iArgPos + iArgLen And iArgPos + iArgLen <= oMarkedData(i).iStart + oMarkedData(i).iLen Then
@@ -261,18 +262,6 @@ Public Class Form7Marker
             End If
         Next
         Return iRtn
-    End Function
-
-    Private Function fCheckOtherMarkArea(ByVal iArgPos As Long, ByVal iArgLen As Long, ByVal iArgSkip As Integer) As Boolean
-        Dim i As Integer
-        For i = 0 To iMarkedCount - 1
-            If i <> iArgSkip And 0 <= oMarkedData(i).iStart Then
-                If oMarkedData(i).iStart <= iArgPos + iArgLen And iArgPos <= oMarkedData(i).iStart + oMarkedData(i).iLen Then
-                    Return True
-                End If
-            End If
-        Next
-        Return False
     End Function
 
     ''' <summary>
@@ -634,7 +623,7 @@ Public Class Form7Marker
                     If 0 < InStr(sTemp, RichTextBox71.Text) Then
                         MsgBox("複数の該当箇所のうち、１個目を選択しました。確認してください。")
                     End If
-                    If fCheckOtherMarkArea(iStartPos, iLen, iCurrentRow) = True Then
+                    If fCheckMarkedDataArea(iStartPos, iLen, iCurrentRow) <> -1 Then
                         MsgBox("既に登録されています")
                         iStartPos = -1
                         subSetText_RichTextBox71()
