@@ -182,7 +182,7 @@ Partial Public Class Form1
             nSP1 = InStr(nSP1, aData, "】" & vbLf & "<EMI")
             If nSP1 = 0 Then Exit For
 
-            sTmp = Mid(aData, Math.Max(1, nSP1 - 10), nSP1 - Math.Max(1, nSP1 - 10))
+            sTmp = Mid(aData, Math.Max(1, nSP1 - 10), Math.Min(10, nSP1 - 1))
             If InStr(sTmp, aTerm) > 0 Then
                 nPicNo = InStr(sTmp, aTerm)
             Else
@@ -233,7 +233,7 @@ Partial Public Class Form1
             nSP1 = InStr(nSP1, aData, "】" & vbLf & "<EMI")
             If nSP1 = 0 Then Exit For
 
-            sTmp = Mid(aData, Math.Max(1, nSP1 - 10), nSP1 - Math.Max(1, nSP1 - 10))
+            sTmp = Mid(aData, Math.Max(1, nSP1 - 10), Math.Min(10, nSP1 - 1))
             If InStr(sTmp, "【数") > 0 Then
                 nPicNo = InStr(sTmp, "【数")
             ElseIf InStr(sTmp, "【式") > 0 Then
@@ -278,7 +278,7 @@ Partial Public Class Form1
             nSP1 = InStr(nSP, aData, "<EMI") ' << IMG
             If nSP1 = 0 Then Exit For
 
-            sTmp = Mid(aData, Math.Max(1, nSP1 - 10), nSP1 - Math.Max(1, nSP1 - 10))
+            sTmp = Mid(aData, Math.Max(1, nSP1 - 10), Math.Min(10, nSP1 - 1))
             nSP2 = InStrRev(sTmp, "【")
             nSP3 = InStrRev(sTmp, vbLf)
             sTmp2 = ""
