@@ -65,9 +65,7 @@ Partial Public Class Form1
         If wk_str <> aVer Then
             'バージョン異なる場合は、既存の設定値を使って、新しくする
             Try
-                ' This is a relative path, so the backup goes to the current working directory
-                ' rather than to sCurDir.
-                wk_doc.Save("config.bak")  'バックアップを取る
+                wk_doc.Save(sCurDir & "\config.bak")  'バックアップを取る
                 ' A stored version starting with "0", including the "0.00" used for a missing
                 ' Version node, has no old values read into memory.
                 If Mid(wk_str, 1, 1) <> "0" Then

@@ -336,7 +336,8 @@ Partial Public Class Form1
             '改行を使用した分割処理の場合
             Do
                 workLenAll = workTxt.IndexOf(vbLf, workLenZenkaku)
-                If workLenZenkaku <> 0 Then
+                ' A text with no line feed at all is one line, ended on the first pass.
+                If workLenZenkaku <> 0 Or workLenAll < 0 Then
                     If workLenAll < 0 Then
                         workPosiEndLine = workPosiTop
                         workPosiEnd = workTxt.Length

@@ -16,5 +16,22 @@ Public Class StartupTests
         Finally
             TestApp.Close()
         End Try
+        ' A config.xml without a Version node is migrated, its backup kept beside it whatever
+        ' folder the program is started from.
+        Dim cfgSet = TestApp.DataDir & "old_config/"
+        Directory.CreateDirectory(cfgSet)
+        File.WriteAllText(cfgSet & "config.xml", "<?xml version=""1.0""?><GAZ></GAZ>")
+        Dim cwd = Directory.GetCurrentDirectory()
+        Directory.SetCurrentDirectory(Path.GetTempPath())
+        Try
+            TestApp.Start("old_config")
+            Assert.True(File.Exists(TestApp.ExeDir & "config.bak"))
+            Assert.Empty(TestApp.Messages)
+        Finally
+            TestApp.Close()
+            Directory.SetCurrentDirectory(cwd)
+            Directory.Delete(cfgSet, True)
+            File.Delete(TestApp.ExeDir & "config.bak")
+        End Try
     End Sub
 End Class

@@ -338,6 +338,13 @@ Public Class TextPaneTests
                         End Sub)
             Assert.Equal({"【０００６】Note tea and a shop;", " tea shop,", " Tea big nice little shop."},
                          TestApp.Get(Function() f.sToolTipText).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Take(3))
+            ' A pane with no line feed (here an empty one) is one line and gives a popup at once.
+            Dim tip = Threading.Tasks.Task.Run(Sub() TestApp.Run(Sub()
+                                                                     f.RichTextBox1.Clear()
+                                                                     f.subTxt_ToolTip_Start()
+                                                                 End Sub))
+            Assert.True(tip.Wait(5000))
+            Assert.Equal("==================================", TestApp.Get(Function() f.sToolTipText))
             Assert.Empty(TestApp.Messages)
         Finally
             Done()
